@@ -1,0 +1,83 @@
+Imports System.Data
+
+Public Class IDGenerator
+
+
+
+    Private Shared Function GetColIDData(ByVal SysParams() As String, ByVal ColID As String) As DataSet
+        Dim strSql As String = "SELECT IDF_PREFIX, IDF_SUFFIX, IDF_LENGTH, IDF_VALUE, IDF_STEP "
+        strSql += " FROM TIDF "
+        strSql += " WHERE IDF_COL = '{0}' "
+        strSql = String.Format(strSql, Replace(ColID, "'", "''"))
+
+        Select Case SysParams(6)
+            Case "0" '直接访问数据库
+                Return DbUtil.GetDataSetSql(SysParams, strSql)
+            Case Else '通过webService
+                My.Settings.DBBase_localhost_WebService = SysParams(7)
+                Dim WebSrv As New localhost.WebService
+                Return WebSrv.GetDataSetSql(SysParams, strSql)
+        End Select
+    End Function
+
+    Private Shared Sub UpdateData(ByVal SysParams() As String, ByVal ColID As String, ByVal Sequence As Integer)
+        Dim strSql As String = "UPDATE TIDF"
+        strSql += " SET IDF_VALUE  = {0} "
+        strSql += " WHERE IDF_COL = '{1}' "
+        strSql = String.Format(strSql, Sequence, Replace(ColID, "'", "''"))
+
+        Select Case SysParams(6)
+            Case "0" '直接访问数据库
+                If DbUtil.ExecuteSql(SysParams, strSql) <> 1 Then
+                    Throw New ACException(SysParams, "01.001.00008")
+                End If
+            Case Else '通过webService
+                My.Settings.DBBase_localhost_WebService = SysParams(7)
+                Dim WebSrv As New localhost.WebService
+                If WebSrv.ExecuteSql(SysParams, strSql) <> 1 Then
+                    Throw New ACException(SysParams, "01.001.00008")
+                End If
+        End Select
+    End Sub
+
+    Public Shared Function GenerateID(ByVal SysParams() As String, ByVal ColID As String) As String
+        Dim ds As DataSet
+
+        Dim strPrefix As String = String.Empty
+        Dim strSuffix As String = String.Empty
+        Dim strID As String = String.Empty
+
+        Dim sequence As Integer = 1
+        Dim strLength As Integer = 4
+        Dim StepValue As Integer = 1 '步长
+
+        ds = GetColIDData(SysParams, ColID)
+
+        If ds.Tables(0).Rows.Count > 0 Then
+            With ds.Tables(0).Rows(0)
+                strPrefix = .Item("IDF_PREFIX").ToString.Trim
+                strSuffix = .Item("IDF_SUFFIX").ToString.Trim
+                StepValue = Convert.ToInt32(.Item("IDF_STEP").ToString.Trim)
+                strLength = Convert.ToInt32(.Item("IDF_LENGTH").ToString.Trim)
+                sequence = Convert.ToInt32(.Item("IDF_VALUE").ToString.Trim)
+
+                UpdateData(SysParams, ColID, sequence + StepValue)
+            End With
+        End If
+
+        '生成ID
+        If strPrefix.Trim <> "" Then
+            strID += strPrefix.Trim
+        End If
+
+        strID += (sequence + StepValue).ToString.PadLeft(strLength, "0"c)
+
+        If strSuffix.Trim <> "" Then
+            strID += strSuffix.Trim
+        End If
+
+        Return strID
+    End Function
+
+
+End Class

@@ -1,0 +1,52 @@
+using System;
+using System.Windows.Forms;
+using System.Threading;
+
+namespace WebAutomation.WebAutomationTasks
+{
+    /// <summary>
+    /// task for navigate to pages
+    /// </summary>
+    public  class NavigateTask
+    {
+        /// <param name="browser">browser to navigate</param>
+        /// <param name="urlToLoad">pade to load</param>
+        public string Execute(WebBrowser browser, string urlToLoad)
+        {
+            // 500 tries of 100 ms each give a wait of about 50 seconds at most.
+            int nRetryCount = 500;
+            bool loadFinished = false;
+            string strRet = "";
+            
+            try
+            {
+                
+                // The handler is added on every call and never removed, so handlers pile up on a
+                // reused browser.
+                browser.DocumentCompleted += delegate(object sender, WebBrowserDocumentCompletedEventArgs e)
+                {
+                    loadFinished = true;
+                };
+
+                browser.Navigate(urlToLoad);
+
+                // Sleep plus DoEvents keeps the UI thread pumping messages, and only that lets
+                // DocumentCompleted fire.
+                while (!loadFinished && nRetryCount > 0)
+                {
+                    System.Threading.Thread.Sleep(100);
+                    Application.DoEvents();
+                    nRetryCount--;
+                }
+                // Reported even when the wait ran out before the page finished loading.
+                strRet = string.Format("Navigated to {0}", urlToLoad);
+            }
+            catch (Exception ex)
+            {
+                strRet = ex.ToString();
+            }
+            return strRet;
+
+        }
+    }
+}
