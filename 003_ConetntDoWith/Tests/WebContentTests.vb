@@ -11,9 +11,6 @@ Public Class WebContentTests
         Dim proxy As String = Environment.GetEnvironmentVariable("http_proxy")
         If String.IsNullOrEmpty(proxy) Then Throw New InvalidOperationException("http_proxy must name the web stand-in, e.g. http://127.0.0.1:18080")
         Net.WebRequest.DefaultWebProxy = New Net.WebProxy(proxy)
-        ' The cache folder c:\TYTemp: under Mono (MONO_IOMAP=all) files there go to c:/TYTemp below
-        ' the working folder.
-        IO.Directory.CreateDirectory("c:/TYTemp")
     End Sub
 
     Private Shared Function Fields(ByVal url As String) As String()
@@ -58,6 +55,16 @@ Public Class WebContentTests
         For Each day As String In {"第一天", "第二天", "第三天", "第四天"}
             Assert.Contains(day, author)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub GetResultContent_BuildsTheReadingPageFromTheModelAndKeepsRepliesApart()
+        Dim page As String = New WebContent().getResultContent(ContentAPP.GetSourceHtml(Forum & "2002.shtml"))
+        Dim html As String = IO.File.ReadAllText(page)
+        Assert.Contains("<title>骑行318国道日记（连载）</title>", html.Replace(vbCr, "").Replace(vbLf, ""))
+        Assert.Contains("第一天", html)
+        Assert.DoesNotContain("支持楼主", html)
+        Assert.Contains("支持楼主", IO.File.ReadAllText(page.Replace(".html", "_msg.html")))
     End Sub
 
     <Fact>

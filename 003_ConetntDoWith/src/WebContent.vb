@@ -9,6 +9,11 @@ Imports System.Security.Cryptography
 ''' keeping the author's posts apart from the replies.
 ''' </summary>
 Public Class WebContent
+    ''' <summary>
+    ''' The folder for cached pages. Mono can't create folders under a drive letter, so it lies in
+    ''' the system's temporary folder rather than at c:\TYTemp.
+    ''' </summary>
+    Private ReadOnly mTempPath As String = IO.Path.Combine(IO.Path.GetTempPath, "TYTemp") & "\"
 
 
     '获取最终得到的文件名
@@ -90,11 +95,11 @@ Public Class WebContent
         strSourceModel = strSourceModel.Replace("$Title$", strTitle)
         strSourceModel = strSourceModel.Replace("$Page$", strPageText)
         Dim cachefolder As String = getUrlHashValue("assas")
-        If Not Directory.Exists("c:\TYTemp\" & cachefolder) Then
-            Directory.CreateDirectory("c:\TYTemp\" & cachefolder)
+        If Not Directory.Exists(mTempPath & cachefolder) Then
+            Directory.CreateDirectory(mTempPath & cachefolder)
         End If
 
-        Dim strcachename As String = "c:\TYTemp\" & cachefolder & "\" & cachefolder & ".html"
+        Dim strcachename As String = mTempPath & cachefolder & "\" & cachefolder & ".html"
         My.Computer.FileSystem.WriteAllText(strcachename, strSourceModel, False, System.Text.Encoding.Default)
         My.Computer.FileSystem.WriteAllText(strcachename.Replace(".html", "_msg.html"), getNoHtmlText(strchatinfo), False, System.Text.Encoding.Default)
 
@@ -174,9 +179,9 @@ Public Class WebContent
                         For Each strpostUrl As String In PartSubpage
                             If strpostUrl.Trim <> "" Then
                                 Dim strHashname As String = getUrlHashValue(strpostUrl)
-                                cachefile_name = "c:\TYTemp\" & strHashname & "\" & strHashname & ".html"
+                                cachefile_name = mTempPath & strHashname & "\" & strHashname & ".html"
                                 ' Sub-page links are pointed at their local cache files,
-                                ' c:\TYTemp\<hash>\<hash>.html.
+                                ' <temporary folder>\TYTemp\<hash>\<hash>.html.
                                 strPageText = strPageText.Replace(strpostUrl, cachefile_name)
                             End If
                         Next
@@ -239,13 +244,13 @@ Public Class WebContent
             End If
 
 
-            If Not Directory.Exists("c:\TYTemp\") Then
-                Directory.CreateDirectory("c:\TYTemp\")
+            If Not Directory.Exists(mTempPath) Then
+                Directory.CreateDirectory(mTempPath)
             End If
             Dim returnhashvalue As String = getUrlHashValue(url)
-            ' The fetched page, with its links rewritten, is cached as c:\TYTemp\<hash of
+            ' The fetched page, with its links rewritten, is cached as TYTemp\<hash of
             ' url>.html.
-            cachefile_name = "c:\TYTemp\" & returnhashvalue & ".html"
+            cachefile_name = mTempPath & returnhashvalue & ".html"
             My.Computer.FileSystem.WriteAllText(cachefile_name, pagestr, False, System.Text.Encoding.Default)
         Catch ex As Exception
             ' On any failure the first field is "error", and the other fields keep whatever was

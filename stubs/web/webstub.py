@@ -70,7 +70,7 @@ def thread_page(host, path):
         return None
     link = lambda k: 'http://%s%s%s%s.shtml' % (host, folder, tid, '' if k == 1 else '_%d' % k)
     out = [HEAD % html.escape(title),
-           '<script>var chrAuthorName = "%s";\nvar chrTitle = "%s";</script>\n</head><body>\n<h1>%s</h1>\n'
+           '<script>var chrAuthorName = "%s"; var chrTitle = "%s";</script>\n</head><body>\n<h1>%s</h1>\n'
            % (author, title, html.escape(title))]
     first = (page - 1) * POSTS_PER_PAGE
     for i, (name, date, lines) in enumerate(posts[first:first + POSTS_PER_PAGE], first):
