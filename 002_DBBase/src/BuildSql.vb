@@ -168,9 +168,9 @@ Public Class BuildSql
     Private Shared Function GetFieldValue(ByVal dataType As FieldDataType, ByVal fldValue As String, ByVal sFormat As String) As String
         Dim strValue As String = ""
         Select Case dataType
-            Case FieldDataType.Numeric
+            Case FieldDataType.FldNumber
                 strValue = SqlStr(fldValue)
-            Case FieldDataType.VarChar
+            Case FieldDataType.FldString
                 If sFormat = "Like" Then
                     strValue = SqlLike(fldValue)
                 ElseIf sFormat = "NotLike" Then
@@ -182,9 +182,9 @@ Public Class BuildSql
                 Else
                     strValue = SqlStr(fldValue)
                 End If
-            Case FieldDataType.DateTime
+            Case FieldDataType.FldDateTime
                 strValue = SqlStr(fldValue)
-            Case FieldDataType.Sql
+            Case FieldDataType.FldColumns
                 strValue = fldValue
         End Select
         Return strValue

@@ -73,7 +73,7 @@ Public NotInheritable Class ResourceCenter
         Dim beginCode As String = "02.001."
 
         For i As Integer = 1 To 99
-            errCode = CStr(CDbl("00000") + i)
+            errCode = (CDbl("00000") + i).ToString("00000")
             errCode = beginCode + errCode.Substring(IIf(5 > errCode.Length, 0, errCode.Length - 5))
             errMesg = rm.GetString(errCode)
             If errMesg Is Nothing OrElse errMesg = "" Then
