@@ -159,6 +159,7 @@ Public Class InfoBar
                 Case Is = "打开电子书( 完整版 )"
                     System.Diagnostics.Process.Start(Me.LinkLabel3.Tag.ToString)
                 Case Is = "下载当前所有音乐"
+                    frmMusic.AddToPlayList(New ConetntDoWith.WebContent().getMusicList(GetSource(CType(Me.Tag, frmWeb).WB.LocationUrl)))
             End Select
         Catch ex As Exception
 
@@ -325,8 +326,8 @@ Public Class InfoBar
             strHTML = strHTML.Replace("$Title$", mResult & " （电梯版）")
             strHTML = strHTML.Replace("$Page$", "")
             ID = getUrlHashValue(mUrl)
-            If Not IO.Directory.Exists("c:\TYTemp\" & ID) Then IO.Directory.CreateDirectory("c:\TYTemp\" & ID)
-            t_File = "c:\TYTemp\" & ID & "\" & ID & ".html" '输出文件
+            If Not IO.Directory.Exists(G_TEMP_PATH & ID) Then IO.Directory.CreateDirectory(G_TEMP_PATH & ID)
+            t_File = G_TEMP_PATH & ID & "\" & ID & ".html" '输出文件
             My.Computer.FileSystem.WriteAllText(t_File, strHTML, False, System.Text.Encoding.Default)
             ' The host must store its frmWeb in this control's Tag, or the navigation below fails
             ' and is swallowed.

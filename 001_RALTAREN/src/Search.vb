@@ -91,10 +91,10 @@ Public Class Search
             mContent = mContent.Replace("$Google$", mGoogleResult)
             mContent = mContent.Replace("$Baidu$", mBaiduResult)
             Dim mKeyValue As String = getUrlHashValue(mKey)
-            If Not System.IO.Directory.Exists("c:\TYTemp\" & mKeyValue) Then
-                System.IO.Directory.CreateDirectory("c:\TYTemp\" & mKeyValue)
+            If Not System.IO.Directory.Exists(G_TEMP_PATH & mKeyValue) Then
+                System.IO.Directory.CreateDirectory(G_TEMP_PATH & mKeyValue)
             End If
-            Dim mFileName As String = "c:\TYTemp\" & mKeyValue & "\" & mKeyValue & ".html"
+            Dim mFileName As String = G_TEMP_PATH & mKeyValue & "\" & mKeyValue & ".html"
             ' Passing False overwrites any earlier page with the same path.
             My.Computer.FileSystem.WriteAllText(mFileName, mContent, False, System.Text.Encoding.UTF8)
             ' Tag must hold a frmWeb. Any other value throws, and the error is shown in the MsgBox

@@ -179,7 +179,8 @@ Public Class frmWeb
     Private Sub WB_StatusTextChange(ByVal sender As Object, ByVal e As csExWB.StatusTextChangeEventArgs) Handles WB.StatusTextChange
         ' Empty status text is ignored, so the last non-empty message stays shown.
         If (e.text.Length > 0) Then
-            AppManager.MainForm.lblStatus.Text = e.text
+            mStrStatus = e.text
+            If mBooNow Then AppManager.MainForm.lblStatus.Text = e.text
         End If
     End Sub
 

@@ -3,6 +3,11 @@ Module modBas
     Public Const G_SPLIT_CHAR_SHORT_LINE As String = "-"
     Public Const G_ROOT_USER_ID As String = "ADMIN"
     Public Const G_XML_SEVER As String = "\\192.168.1.160"
+    ''' <summary>
+    ''' The folder for cached and generated pages. Mono can't create folders under a drive letter,
+    ''' so it lies in the system's temporary folder rather than at c:\TYTemp.
+    ''' </summary>
+    Public ReadOnly G_TEMP_PATH As String = IO.Path.Combine(IO.Path.GetTempPath, "TYTemp") & "\"
 
     Private strConect As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
     "Data Source=" & System.Windows.Forms.Application.StartupPath & "\TY.mdb;" & _
