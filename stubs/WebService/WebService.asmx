@@ -1,7 +1,7 @@
 <%@ WebService Language="C#" Class="WebService" %>
 // Stand-in for the data web service that DBBase's localhost.WebService calls when sysParams(6)
 // is not "0": its two called methods run the SQL through DBBase.DbUtil on the database that
-// sysParams(2) names. Hosted by xsp4 (start.sh).
+// sysParams(2) names. Hosted by Host.cs in place of xsp4 (start.sh).
 using System.Data;
 
 [System.Web.Services.WebService(Namespace = "http://tempuri.org/")]
