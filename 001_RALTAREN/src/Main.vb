@@ -163,6 +163,8 @@ Public Class Main
                 theCapture.CaptureScreenToFile(Filename, Imaging.ImageFormat.Png)
 
         End Select
+        frmImageUpdate.Show()
+        frmImageUpdate.show_ImageControl(Filename)
 
     End Sub
     Public Sub HotKey_Press()
