@@ -1,5 +1,8 @@
 Imports System.Threading
 
+' The tests share one UI thread and the program's one main window, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs test steps on one STA thread that pumps Windows Forms messages, as the program's own UI
 ''' thread does, and starts the program's main window there the way frmMain.Main does.
@@ -7,6 +10,31 @@ Imports System.Threading
 Public Module UiThread
     Private mLoop As Control
     Private ReadOnly mLock As New Object
+
+    ''' <summary>The texts of the message boxes shown, each answered with DialogAnswer.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Public DialogAnswer As DialogResult = DialogResult.Yes
+    ''' <summary>What to do with a modal form that is not a message box (Nothing: cancel it).</summary>
+    Public OnDialog As Action(Of Form)
+    ''' <summary>What the UI thread's event handlers threw, where the program would show a dialog.</summary>
+    Public ReadOnly Errors As New List(Of Exception)
+
+    ''' <summary>Answers the modal forms that the program opens, as a user would.</summary>
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.Modal AndAlso f.Visible Then
+                Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If text IsNot Nothing Then
+                    Messages.Add(CStr(text.GetValue(f)))
+                    f.DialogResult = DialogAnswer
+                ElseIf OnDialog IsNot Nothing Then
+                    OnDialog(f)
+                Else
+                    f.DialogResult = DialogResult.Cancel
+                End If
+            End If
+        Next
+    End Sub
 
     Private Sub EnsureLoop()
         SyncLock mLock
@@ -16,6 +44,9 @@ Public Module UiThread
                                     mLoop = New Control
                                     mLoop.CreateControl()
                                     Dim h As IntPtr = mLoop.Handle
+                                    AddHandler Application.ThreadException, Sub(o, ex) Errors.Add(ex.Exception)
+                                    Dim watch As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+                                    AddHandler watch.Tick, AddressOf AnswerDialogs
                                     ready.Set()
                                     Application.Run()
                                 End Sub)
@@ -57,12 +88,14 @@ Public Module UiThread
     End Function
 
     ''' <summary>
-    ''' Starts the program as frmMain.Main does, on a fresh TY.mdb made from TY.sql, and returns once
-    ''' its first tab has loaded.
+    ''' Starts the program as frmMain.Main does (without a second message loop), on a fresh TY.mdb
+    ''' made from TY.sql.
     ''' </summary>
     Public Function StartProgram() As RALTAREN.frmMain
         Run(Sub()
                 If RALTAREN.AppManager.MainForm IsNot Nothing Then RALTAREN.AppManager.MainForm.Dispose()
+                ' Under the test host the program's folder (Application.StartupPath) is the host's.
+                IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TY.sql"), IO.Path.Combine(Application.StartupPath, "TY.sql"), True)
                 IO.File.Delete(IO.Path.Combine(Application.StartupPath, "TY.mdb"))
                 RALTAREN.AppManager.MainForm = New RALTAREN.frmMain
                 RALTAREN.AppManager.MainForm.Show()

@@ -265,7 +265,7 @@ Public Class frmWeb
                 Dim sFixUrl As String = AppManager.FixURL(sTmpStr)
                 If AppManager.IsValidUrl(sTmpStr) Then
 
-                    addNewWeb(sTmpStr)
+                    addNewWeb(sFixUrl)
 
 
                 Else
@@ -306,7 +306,8 @@ Public Class frmWeb
                 For Each oitem As ToolStripItem In CMSearch.Items
 
                     If Not oitem.Tag Is Nothing Then
-                        If oitem.Tag.ToString <> "" And oitem.Tag.ToString <> "all" Then
+                        ' Only the engines' address templates; "vs", "page" and "music" are not addresses.
+                        If oitem.Tag.ToString.IndexOf("{searchTerms}") > -1 Then
                             addNewWeb(oitem.Tag.ToString.Replace("{searchTerms}", CMSearch.Tag.ToString))
                         End If
                     End If

@@ -39,13 +39,14 @@ Partial Class frmWeb
         Me.Search1 = New RALTAREN.Search
         Me.InfoBar1 = New RALTAREN.InfoBar
         Me.VsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.AllToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
         Me.CMSearch.SuspendLayout()
         Me.SuspendLayout()
         '
         'CMSearch
         '
-        Me.CMSearch.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VsToolStripMenuItem, Me.ToolStripSeparator1, Me.BaiduToolStripMenuItem, Me.GoogleToolStripMenuItem, Me.ToolStripSeparator4, Me.PageToolStripMenuItem, Me.天涯站内ToolStripMenuItem, Me.ToolStripSeparator2, Me.MusicToolStripMenuItem, Me.BaidumusicToolStripMenuItem, Me.ToolStripSeparator3, Me.KeywordToolStripMenuItem})
+        Me.CMSearch.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VsToolStripMenuItem, Me.AllToolStripMenuItem, Me.ToolStripSeparator1, Me.BaiduToolStripMenuItem, Me.GoogleToolStripMenuItem, Me.ToolStripSeparator4, Me.PageToolStripMenuItem, Me.天涯站内ToolStripMenuItem, Me.ToolStripSeparator2, Me.MusicToolStripMenuItem, Me.BaidumusicToolStripMenuItem, Me.ToolStripSeparator3, Me.KeywordToolStripMenuItem})
         Me.CMSearch.Name = "CMSearch"
         Me.CMSearch.Size = New System.Drawing.Size(164, 226)
         '
@@ -175,6 +176,13 @@ Partial Class frmWeb
         Me.VsToolStripMenuItem.Tag = "vs"
         Me.VsToolStripMenuItem.Text = "谷歌VS百度搜索"
         '
+        'AllToolStripMenuItem
+        '
+        Me.AllToolStripMenuItem.Name = "AllToolStripMenuItem"
+        Me.AllToolStripMenuItem.Size = New System.Drawing.Size(163, 22)
+        Me.AllToolStripMenuItem.Tag = "all"
+        Me.AllToolStripMenuItem.Text = "全部搜索引擎"
+        '
         'ToolStripSeparator1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
@@ -210,5 +218,6 @@ Partial Class frmWeb
     Friend WithEvents Search1 As RALTAREN.Search
     Friend WithEvents WB As csExWB.cEXWB
     Friend WithEvents VsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AllToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
 End Class
