@@ -92,6 +92,10 @@ Public Module UiThread
     ''' made from TY.sql.
     ''' </summary>
     Public Function StartProgram() As RALTAREN.frmMain
+        ' Mono's settings provider reads the entry assembly's .config, and the test host has none:
+        ' DBBase gets the provider that the program's app.config names.
+        Dim dbSettings = GetType(DBBase.AppDB).Assembly.GetType("DBBase.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        CType(dbSettings, Configuration.ApplicationSettingsBase)("OleDbInvariantName") = "JetSqlite"
         Run(Sub()
                 If RALTAREN.AppManager.MainForm IsNot Nothing Then RALTAREN.AppManager.MainForm.Dispose()
                 ' Under the test host the program's folder (Application.StartupPath) is the host's.

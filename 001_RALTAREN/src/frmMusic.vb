@@ -48,7 +48,7 @@ Public Class frmMusic
             If strSong.IndexOf("|") > -1 Then
                 Dim aSong() As String = strSong.Split("|"c)
                 TMUSIC_Add(sysParams, "", aSong(0), "", String.Format(LrcAddress, Uri.EscapeDataString(aSong(0))), "", "", _
-                           IO.Path.GetExtension(aSong(1)).TrimStart("."c), "", aSong(1), "", "", Format(Now, "yyyy-MM-dd HH:mm:ss"))
+                           IO.Path.GetExtension(aSong(1)).TrimStart("."c), "", aSong(1), "", "", Format(Now, "yyyy-MM-dd HH:mm:ss.fff"))
             End If
         Next
         AppManager.MainForm.MusicListen1.getMusicList("")

@@ -71,6 +71,6 @@ Public Class WebContentTests
     Public Sub GetMusicList_ListsTheSongsAndSkipsTheLyricEntries()
         Dim page As String = ContentAPP.GetSourceHtml("http://mp3.baidu.com/m?f=ms&tn=baidump3&word=" & Uri.EscapeDataString("老歌") & "&lm=-1")
         Assert.Contains("歌词", page)
-        Assert.Equal("月亮代表我的心|http://mp3.baidu.com/song/1.mp3▓甜蜜蜜|http://mp3.baidu.com/song/2.mp3▓茉莉花|http://mp3.baidu.com/song/3.wma▓", New WebContent().getMusicList(page))
+        Assert.Equal("湖边的月光|http://mp3.baidu.com/song/1.mp3▓春风里的笑|http://mp3.baidu.com/song/2.mp3▓山间小调|http://mp3.baidu.com/song/3.wma▓", New WebContent().getMusicList(page))
     End Sub
 End Class
