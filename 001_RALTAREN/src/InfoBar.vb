@@ -11,8 +11,8 @@ Public Class InfoBar
     Private Sub InfoBar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Dock = DockStyle.Top
         Me.LinkLabel1.Tag = ""
-        Me.CheckBox1.Checked = My.Settings.AutoLZ
         iniBackGround1()
+        Me.CheckBox1.Checked = My.Settings.AutoLZ
     End Sub
 
     Private Sub pbClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbClose.Click
