@@ -40,20 +40,30 @@ Public Module UiThread
         SyncLock mLock
             If mLoop IsNot Nothing Then Exit Sub
             Dim ready As New ManualResetEvent(False)
+            Dim failed As Exception = Nothing
             Dim t As New Thread(Sub()
-                                    mLoop = New Control
-                                    mLoop.CreateControl()
-                                    Dim h As IntPtr = mLoop.Handle
-                                    AddHandler Application.ThreadException, Sub(o, ex) Errors.Add(ex.Exception)
-                                    Dim watch As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
-                                    AddHandler watch.Tick, AddressOf AnswerDialogs
-                                    ready.Set()
+                                    Try
+                                        Dim c As New Control
+                                        c.CreateControl()
+                                        Dim h As IntPtr = c.Handle
+                                        AddHandler Application.ThreadException, Sub(o, ex) Errors.Add(ex.Exception)
+                                        Dim watch As New System.Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+                                        AddHandler watch.Tick, AddressOf AnswerDialogs
+                                        mLoop = c
+                                    Catch ex As Exception
+                                        failed = ex
+                                        Exit Sub
+                                    Finally
+                                        ready.Set()
+                                    End Try
                                     Application.Run()
                                 End Sub)
             t.SetApartmentState(ApartmentState.STA)
             t.IsBackground = True
             t.Start()
+            ' The test host swallows a thread's exception: a UI thread that could not start is reported here.
             ready.WaitOne()
+            If failed IsNot Nothing Then Throw New InvalidOperationException("The UI thread did not start", failed)
         End SyncLock
     End Sub
 
