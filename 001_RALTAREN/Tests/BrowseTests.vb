@@ -1,7 +1,7 @@
 Imports RALTAREN
 
 ''' <summary>
-''' Issue 5: browsing in tabs, searching from dropped text, the two-engine search panel and forum
+''' Browsing in tabs, searching from dropped text, the two-engine search panel and forum
 ''' threads made into e-books, run from the program's start against the web stand-in.
 ''' </summary>
 Public Class BrowseTests
@@ -117,6 +117,7 @@ Public Class BrowseTests
     <Fact>
     Public Sub DroppedAddress_OpensInANewTab()
         UiThread.Run(Sub() Drop("www.tianya.cn/publicforum/content/free/1/1001.shtml"))
+        Assert.Equal(2, UiThread.Eval(Function() Main.tc1.TabPages.Count))
         Assert.Equal("周末去西湖走走", Web.Text)
     End Sub
 
@@ -175,6 +176,17 @@ Public Class BrowseTests
         Dim bar As InfoBar = MakeEBook(Forum & "1001.shtml", True)
         Assert.Contains("湖边的柳树已经很绿了", IO.File.ReadAllText(bar.LinkLabel2.Tag.ToString))
         Assert.Equal("打开电子书( 楼主版 )", UiThread.Eval(Function() bar.LinkLabel2.Text))
+    End Sub
+
+    <Fact>
+    Public Sub EBook_OfASecondThreadInTheSameTab_HasItsOwnPosts_AndTheBarStaysOnTheBook()
+        MakeEBook(Forum & "1001.shtml", True)
+        Dim bar As InfoBar = MakeEBook(Forum & "2002.shtml", True)
+        Dim lz As String = IO.File.ReadAllText(bar.LinkLabel2.Tag.ToString)
+        Assert.Contains("第四天", lz)
+        Assert.DoesNotContain("湖边的柳树已经很绿了", lz)
+        Go(UiThread.Eval(Function() Web.WB.LocationUrl))
+        Assert.True(UiThread.Eval(Function() bar.Visible AndAlso bar.LinkLabel3.Text = "打开电子书( 完整版 )"))
     End Sub
 
     <Fact>

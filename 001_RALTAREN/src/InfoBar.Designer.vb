@@ -90,7 +90,7 @@ Partial Class InfoBar
         Me.LinkLabel2.TabIndex = 4
         Me.LinkLabel2.TabStop = True
         Me.LinkLabel2.Text = "只看作者"
-        Me.LinkLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LinkLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkLabel2.Visible = False
         '
         'LinkLabel3
@@ -104,7 +104,7 @@ Partial Class InfoBar
         Me.LinkLabel3.TabIndex = 5
         Me.LinkLabel3.TabStop = True
         Me.LinkLabel3.Text = "只看作者"
-        Me.LinkLabel3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LinkLabel3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.LinkLabel3.Visible = False
         '
         'CheckBox1

@@ -124,6 +124,15 @@ Public Class InfoBar
             End If
         End Get
         Set(ByVal value As String)
+            ' A new thread starts from nothing, as the bar's first thread does: no text collected
+            ' and no book made.
+            mType = ""
+            mResult = ""
+            strWebContent = ""
+            strWebContentLY = ""
+            intSubPage = 0
+            intError = 0
+            Me.PictureBox1.Tag = Nothing
             Me.LinkLabel3.Tag = value
         End Set
     End Property

@@ -77,18 +77,18 @@ Partial Class frmFind
         '
         'radUp
         '
-        Me.radUp.AutoSize = True
         Me.radUp.Location = New System.Drawing.Point(140, 45)
         Me.radUp.Name = "radUp"
+        Me.radUp.Size = New System.Drawing.Size(55, 17)
         Me.radUp.TabIndex = 5
         Me.radUp.Text = "向上"
         '
         'radDown
         '
-        Me.radDown.AutoSize = True
         Me.radDown.Checked = True
         Me.radDown.Location = New System.Drawing.Point(200, 45)
         Me.radDown.Name = "radDown"
+        Me.radDown.Size = New System.Drawing.Size(55, 17)
         Me.radDown.TabIndex = 6
         Me.radDown.TabStop = True
         Me.radDown.Text = "向下"

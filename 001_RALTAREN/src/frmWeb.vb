@@ -419,7 +419,7 @@ Public Class frmWeb
         Try
             ' Local temp files and blank pages return early and leave the info bar as it was; they
             ' do not hide it.
-            If sUrl.IndexOf("file:///C:/TYTemp/") > -1 Or sUrl = "about:blank" Then
+            If sUrl.IndexOf(New Uri(G_TEMP_PATH.Replace("\", "/")).AbsoluteUri) > -1 Or sUrl = "about:blank" Then
                 Exit Sub
             ElseIf (sUrl.ToLower.IndexOf("/content") > -1 Or sUrl.ToLower.IndexOf("/showarticle") > -1) And sUrl.ToLower.IndexOf(".tianya.cn") > -1 Then
                 InfoBar1.Tag = Me
