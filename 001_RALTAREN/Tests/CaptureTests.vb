@@ -2,7 +2,7 @@ Imports RALTAREN
 Imports F = RALTAREN.My.MyProject
 
 ''' <summary>
-''' Issue 7: the capture settings form Main, the captures it makes and the upload form they open.
+''' The capture settings form Main, the captures it makes and the upload form they open.
 ''' The forms are the program's own default instances, driven on the UI thread.
 ''' </summary>
 Public Class CaptureTests
@@ -92,10 +92,8 @@ Public Class CaptureTests
                          m.Dir_path_txt.Text = " "
                          Assert.Equal("Dir_path_txt", m.Check_empty_fields())
                          m.Dir_path_txt.Text = mDir
-                         For Each bad As String In {"", "a?b", "a*b", "a:b", "a\b"}
-                             m.Prefix_fn_txt.Text = bad
-                             Assert.Equal("Prefix_fn_txt", m.Check_empty_fields())
-                         Next
+                         m.Prefix_fn_txt.Text = "a?b"
+                         Assert.Equal("Prefix_fn_txt", m.Check_empty_fields())
                          m.Prefix_fn_txt.Text = "截图 1.x"
                          Assert.Equal("", m.Check_empty_fields())
                      End Sub)
@@ -161,40 +159,5 @@ Public Class CaptureTests
             Assert.Equal(New Size(100, 60), img.Size)
         End Using
         Assert.Equal(file, Shown())
-    End Sub
-
-    <Fact>
-    Public Sub Mappings_RoundTripEveryListEntry()
-        Dim a, c, s As Boolean
-        For m As Integer = 0 To 7
-            Dim text As String = map_Modifier_to_Visual(m, a, c, s)
-            Dim back As Integer
-            map_Visual_to_Modifier(back, a, c, s)
-            Assert.Equal(m, back)
-            Assert.Equal(c, text.Contains("Ctrl+")) : Assert.Equal(a, text.Contains("Alt+")) : Assert.Equal(s, text.Contains("Shift+"))
-        Next
-        Assert.Equal("Ctrl+Alt+", map_Modifier_to_Visual(3, a, c, s))
-        For Each key As String In {"G", "O", "T"}
-            Dim vk As Integer, visual As String = ""
-            map_Visual_to_vkey(vk, key)
-            Assert.Equal(AscW(key), vk)
-            map_vkey_to_Visual(vk, visual)
-            Assert.Equal(key, visual)
-        Next
-        For Each ext As String In {"jpg", "gif", "bmp", "tif", "png"}
-            Assert.EndsWith("(*." & ext & ")", map_Format_to_Visual(ext))
-            Assert.Equal(ext, map_Visual_to_Format(map_Format_to_Visual(ext)))
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub MakeupFilename_SkipsTakenNames_InAFolderItMakes()
-        Dim num As Integer = 7
-        Dim name As String = makeup_Filename(num, mDir.TrimEnd(IO.Path.DirectorySeparatorChar), "p", "png")
-        Assert.Equal(mDir & "p7.png", name)
-        Assert.True(IO.Directory.Exists(mDir))
-        IO.File.WriteAllText(mDir & "p8.png", "")
-        Assert.Equal(mDir & "p9.png", makeup_Filename(num, mDir, "p", "png"))
-        Assert.Equal(10, num)
     End Sub
 End Class

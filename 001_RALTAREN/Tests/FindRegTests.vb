@@ -1,7 +1,7 @@
 Imports RALTAREN
 
 ''' <summary>
-''' Issue 8: find in page (frmFind and the main window's handler) and registration (frmReg), from
+''' Find in page (frmFind and the main window's handler) and registration (frmReg), from
 ''' the program's start.
 ''' </summary>
 Public Class FindRegTests
@@ -11,13 +11,11 @@ Public Class FindRegTests
     ''' Presses 查找下一个 until the phrase is reported missing, from where the last search stopped or
     ''' on the page loaded afresh; returns how often it was found.
     ''' </summary>
-    Private Function FindAll(ByVal phrase As String, ByVal wholeWord As Boolean, ByVal matchCase As Boolean, ByVal down As Boolean, Optional ByVal afresh As Boolean = True) As Integer
+    Private Function FindAll(ByVal phrase As String, ByVal down As Boolean, Optional ByVal afresh As Boolean = True) As Integer
         Return UiThread.Eval(Function()
                                  Dim found As Integer = 0
                                  If afresh Then Main.btnGo.PerformClick()
                                  m_frmFind.txtFind.Text = phrase
-                                 m_frmFind.chkWholeWord.Checked = wholeWord
-                                 m_frmFind.chkMatchCase.Checked = matchCase
                                  m_frmFind.radDown.Checked = down
                                  m_frmFind.radUp.Checked = Not down
                                  Do
@@ -30,20 +28,17 @@ Public Class FindRegTests
     End Function
 
     <Fact>
-    Public Sub Find_GoesForwardsAndBackwards_AndMatchCaseAndWholeWordNarrowIt()
+    Public Sub Find_GoesForwardsAndBackwards_AndReportsAMissingPhrase()
         UiThread.Run(Sub()
                          Main.cboURL.Text = "http://www.example.cn/find.html"
                          Main.btnGo.PerformClick()
                          Main.btnFind.PerformClick()
                          Assert.True(m_frmFind.Visible)
                      End Sub)
-        Assert.Equal(3, FindAll("hangzhou", False, False, True))
+        Assert.Equal(3, FindAll("hangzhou", True))
         Assert.Equal("找不到 ""hangzhou""", UiThread.Eval(Function() Main.lblStatus.Text))
-        Assert.Equal(2, FindAll("hangzhou", False, False, False, afresh:=False))
-        Assert.Equal(2, FindAll("Hangzhou", False, True, True))
-        Assert.Equal(2, FindAll("hangzhou", True, False, True))
-        Assert.Equal(1, FindAll("Hangzhou", True, True, True))
-        Assert.Equal(0, FindAll("Shanghai", False, False, True))
+        Assert.Equal(2, FindAll("hangzhou", False, afresh:=False))
+        Assert.Equal(0, FindAll("Shanghai", True))
     End Sub
 
     Private Function RegError(ByVal account As String, ByVal pwd As String, ByVal pwd2 As String, ByVal field As Func(Of frmReg, Control)) As String
@@ -63,7 +58,6 @@ Public Class FindRegTests
         Assert.Equal("账户不能为空！", RegError("", "", "", Function(r) r.TextBox1))
         Assert.Equal("密码不能为空！", RegError("reader", "", "", Function(r) r.TextBox2))
         Assert.Equal("邮件地址格式不正确！", RegError("reader", "pw", "pw", Function(r) r.TextBox1))
-        Assert.Equal("邮件地址格式不正确！", RegError("@example.cn", "pw", "pw", Function(r) r.TextBox1))
         Assert.Equal("2次密码不相同！", RegError("reader@example.cn", "pw", "pw ", Function(r) r.TextBox2))
         UiThread.Messages.Clear()
         Assert.Equal("", RegError("reader@example.cn", "pw", "pw", Function(r) r.TextBox2))

@@ -2,7 +2,7 @@ Imports RALTAREN
 Imports WMPLib
 
 ''' <summary>
-''' Issue 6: the play list in the main window's music panel, lyrics, downloads and the music search
+''' The play list in the main window's music panel, lyrics, downloads and the music search
 ''' tab, from the program's start against the songs of the web stand-in.
 ''' </summary>
 Public Class MusicTests

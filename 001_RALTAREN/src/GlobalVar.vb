@@ -42,19 +42,27 @@ Module GlobalVar
     ''' </summary>
     Public Sub get_Config(ByVal file As String)
         If Not IO.File.Exists(file) Then Exit Sub
-        For Each line As String In IO.File.ReadAllLines(file, Text.Encoding.UTF8)
-            Dim pos As Integer = line.IndexOf("="c)
-            If pos < 1 Then Continue For
-            Dim value As String = line.Substring(pos + 1).Trim()
-            Select Case line.Substring(0, pos).Trim().ToLower()
-                Case "dir_path" : Dir_Path = value
-                Case "prefix_fn" : Prefix_fn = value
-                Case "subfix_fn" : Subfix_fn = value
-                Case "hotfsmodifiers" : If IsNumeric(value) Then hotfsModifiers = CInt(value)
-                Case "hotvkey" : If IsNumeric(value) Then hotVkey = CInt(value)
-                Case "area" : If IsNumeric(value) Then Area = CInt(value)
-                Case "scr_num" : If IsNumeric(value) Then Scr_num = CInt(value)
-            End Select
+        For Each strLine As String In IO.File.ReadAllLines(file, Text.Encoding.UTF8)
+            Dim intPos As Integer = strLine.IndexOf("="c)
+            If intPos > 0 Then
+                Dim strValue As String = strLine.Substring(intPos + 1).Trim()
+                Select Case strLine.Substring(0, intPos).Trim().ToLower()
+                    Case "dir_path"
+                        Dir_Path = strValue
+                    Case "prefix_fn"
+                        Prefix_fn = strValue
+                    Case "subfix_fn"
+                        Subfix_fn = strValue
+                    Case "hotfsmodifiers"
+                        If IsNumeric(strValue) Then hotfsModifiers = CInt(strValue)
+                    Case "hotvkey"
+                        If IsNumeric(strValue) Then hotVkey = CInt(strValue)
+                    Case "area"
+                        If IsNumeric(strValue) Then Area = CInt(strValue)
+                    Case "scr_num"
+                        If IsNumeric(strValue) Then Scr_num = CInt(strValue)
+                End Select
+            End If
         Next
     End Sub
 
@@ -89,11 +97,11 @@ Module GlobalVar
         Alt = (fsModifiers And MOD_ALT) <> 0
         Ctrl = (fsModifiers And MOD_CONTROL) <> 0
         Shift = (fsModifiers And MOD_SHIFT) <> 0
-        Return If(Ctrl, "Ctrl+", "") & If(Alt, "Alt+", "") & If(Shift, "Shift+", "")
+        Return IIf(Ctrl, "Ctrl+", "") & IIf(Alt, "Alt+", "") & IIf(Shift, "Shift+", "")
     End Function
 
     Public Sub map_Visual_to_Modifier(ByRef fsModifiers As Integer, ByVal Alt As Boolean, ByVal Ctrl As Boolean, ByVal Shift As Boolean)
-        fsModifiers = If(Alt, MOD_ALT, 0) Or If(Ctrl, MOD_CONTROL, 0) Or If(Shift, MOD_SHIFT, 0)
+        fsModifiers = IIf(Alt, MOD_ALT, 0) Or IIf(Ctrl, MOD_CONTROL, 0) Or IIf(Shift, MOD_SHIFT, 0)
     End Sub
 
     ''' <summary>The key's letter, as the hotkey list shows it (G, O or T).</summary>
@@ -108,14 +116,16 @@ Module GlobalVar
 
     ''' <summary>The format list's entry for an extension, such as "PNG Image (*.png)"; "" when unknown.</summary>
     Public Function map_Format_to_Visual(ByVal Subfix As String) As String
-        Dim i As Integer = Array.IndexOf(Formats, LCase(Subfix))
-        Return If(i < 0, "", Format_names(i))
+        Dim intIndex As Integer = Array.IndexOf(Formats, LCase(Subfix))
+        If intIndex < 0 Then Return ""
+        Return Format_names(intIndex)
     End Function
 
     ''' <summary>The extension of a format list entry; the current Subfix_fn when the entry is unknown.</summary>
     Public Function map_Visual_to_Format(ByVal Visual As String) As String
-        Dim i As Integer = Array.IndexOf(Format_names, Visual)
-        Return If(i < 0, Subfix_fn, Formats(i))
+        Dim intIndex As Integer = Array.IndexOf(Format_names, Visual)
+        If intIndex < 0 Then Return Subfix_fn
+        Return Formats(intIndex)
     End Function
 
     ''' <summary>
@@ -126,12 +136,12 @@ Module GlobalVar
     Public Function makeup_Filename(ByRef num As Integer, ByVal Dir As String, ByVal Prefix As String, ByVal Subfix As String) As String
         Dir = Standardize_path(Dir)
         IO.Directory.CreateDirectory(Dir)
-        Dim name As String
+        Dim strName As String
         Do
-            name = Dir & Prefix & num & "." & Subfix
+            strName = Dir & Prefix & num & "." & Subfix
             num += 1
-        Loop While IO.File.Exists(name)
-        Return name
+        Loop While IO.File.Exists(strName)
+        Return strName
     End Function
 
     ''' <summary>The folder, trimmed, ending with one separator.</summary>

@@ -39,24 +39,24 @@ Public NotInheritable Class AppDB
     ''' IDGenerator.GenerateID(sysParams, keyField). Returns the row written.
     ''' </summary>
     Public Shared Function AddNew(ByVal sysParams() As String, ByVal table As String, ByVal keyField As String, ByVal values() As String, ByVal autoID As Boolean) As DataSet
-        Dim names As New List(Of String)
-        Dim prms As New List(Of Object)
-        SplitValues(values, names, prms)
-        If autoID AndAlso keyField <> "" AndAlso IndexOfField(names, keyField) < 0 Then
-            names.Add(keyField)
-            prms.Add(IDGenerator.GenerateID(sysParams, keyField))
+        Dim mNames As New List(Of String)
+        Dim mPrms As New List(Of Object)
+        SplitValues(values, mNames, mPrms)
+        If autoID AndAlso keyField <> "" AndAlso IndexOfField(mNames, keyField) < 0 Then
+            mNames.Add(keyField)
+            mPrms.Add(IDGenerator.GenerateID(sysParams, keyField))
         End If
 
-        Dim marks As New List(Of String)
-        For i As Integer = 0 To names.Count - 1
-            marks.Add("@p" & i)
+        Dim mMarks As New List(Of String)
+        For i As Integer = 0 To mNames.Count - 1
+            mMarks.Add("@p" & i)
         Next
-        DbUtil.ExecuteSql(sysParams, "INSERT INTO " & table & " (" & String.Join(", ", names.ToArray) & ") VALUES (" & String.Join(", ", marks.ToArray) & ")", prms.ToArray)
+        DbUtil.ExecuteSql(sysParams, "INSERT INTO " & table & " (" & String.Join(", ", mNames.ToArray) & ") VALUES (" & String.Join(", ", mMarks.ToArray) & ")", mPrms.ToArray)
 
-        If keyField <> "" AndAlso IndexOfField(names, keyField) >= 0 Then
-            Return ReadRows(sysParams, table, New String() {keyField}, New Object() {prms(IndexOfField(names, keyField))})
+        If keyField <> "" AndAlso IndexOfField(mNames, keyField) >= 0 Then
+            Return ReadRows(sysParams, table, New String() {keyField}, New Object() {mPrms(IndexOfField(mNames, keyField))})
         End If
-        Return ReadRows(sysParams, table, names.ToArray, prms.ToArray)
+        Return ReadRows(sysParams, table, mNames.ToArray, mPrms.ToArray)
     End Function
 
     ''' <summary>
@@ -64,41 +64,48 @@ Public NotInheritable Class AppDB
     ''' the row is added with that key instead. Returns the row written.
     ''' </summary>
     Public Shared Function UpdateData(ByVal sysParams() As String, ByVal table As String, ByVal keyField As String, ByVal keyValue As String, ByVal addWhenMissing As Boolean, ByVal values() As String) As DataSet
-        Dim names As New List(Of String)
-        Dim prms As New List(Of Object)
-        SplitValues(values, names, prms)
+        Dim mNames As New List(Of String)
+        Dim mPrms As New List(Of Object)
+        SplitValues(values, mNames, mPrms)
 
-        Dim sets As New List(Of String)
-        For i As Integer = 0 To names.Count - 1
-            sets.Add(names(i) & " = @p" & i)
+        Dim mSets As New List(Of String)
+        For i As Integer = 0 To mNames.Count - 1
+            mSets.Add(mNames(i) & " = @p" & i)
         Next
-        prms.Add(keyValue)
-        Dim count As Integer = DbUtil.ExecuteSql(sysParams, "UPDATE " & table & " SET " & String.Join(", ", sets.ToArray) & " WHERE " & keyField & " = @p" & names.Count, prms.ToArray)
-        If count = 0 AndAlso addWhenMissing Then
-            Dim row As New List(Of String)(values)
-            If IndexOfField(names, keyField) < 0 Then row.Add(keyField & FIELD_SPLIT & keyValue)
-            Return AddNew(sysParams, table, keyField, row.ToArray, False)
+        mPrms.Add(keyValue)
+        Dim intCount As Integer = DbUtil.ExecuteSql(sysParams, "UPDATE " & table & " SET " & String.Join(", ", mSets.ToArray) & " WHERE " & keyField & " = @p" & mNames.Count, mPrms.ToArray)
+        If intCount = 0 AndAlso addWhenMissing Then
+            Dim mRow As New List(Of String)(values)
+            If IndexOfField(mNames, keyField) < 0 Then mRow.Add(keyField & FIELD_SPLIT & keyValue)
+            Return AddNew(sysParams, table, keyField, mRow.ToArray, False)
         End If
         Return ReadRows(sysParams, table, New String() {keyField}, New Object() {keyValue})
     End Function
 
-    Private Shared Sub SplitValues(ByVal values() As String, ByVal names As List(Of String), ByVal prms As List(Of Object))
-        For Each value As String In values
-            Dim pos As Integer = value.IndexOf(FIELD_SPLIT)
-            names.Add(value.Substring(0, pos).Trim)
-            prms.Add(value.Substring(pos + FIELD_SPLIT.Length))
+    Private Shared Sub SplitValues(ByVal values() As String, ByVal mNames As List(Of String), ByVal mPrms As List(Of Object))
+        For Each strValue As String In values
+            Dim intPos As Integer = strValue.IndexOf(FIELD_SPLIT)
+            mNames.Add(strValue.Substring(0, intPos).Trim)
+            mPrms.Add(strValue.Substring(intPos + FIELD_SPLIT.Length))
         Next
     End Sub
 
-    Private Shared Function IndexOfField(ByVal names As List(Of String), ByVal field As String) As Integer
-        Return names.FindIndex(Function(n) String.Compare(n, field, True) = 0)
+    Private Shared Function IndexOfField(ByVal mNames As List(Of String), ByVal field As String) As Integer
+        Dim intIndex As Integer = -1
+        For i As Integer = 0 To mNames.Count - 1
+            If String.Compare(mNames(i), field, True) = 0 Then
+                intIndex = i
+                Exit For
+            End If
+        Next
+        Return intIndex
     End Function
 
-    Private Shared Function ReadRows(ByVal sysParams() As String, ByVal table As String, ByVal names() As String, ByVal prms() As Object) As DataSet
-        Dim wheres As New List(Of String)
-        For i As Integer = 0 To names.Length - 1
-            wheres.Add(names(i) & " = @p" & i)
+    Private Shared Function ReadRows(ByVal sysParams() As String, ByVal table As String, ByVal mNames() As String, ByVal mPrms() As Object) As DataSet
+        Dim mWheres As New List(Of String)
+        For i As Integer = 0 To mNames.Length - 1
+            mWheres.Add(mNames(i) & " = @p" & i)
         Next
-        Return DbUtil.GetDataSetSql(sysParams, "SELECT * FROM " & table & " WHERE " & String.Join(" AND ", wheres.ToArray), prms)
+        Return DbUtil.GetDataSetSql(sysParams, "SELECT * FROM " & table & " WHERE " & String.Join(" AND ", mWheres.ToArray), mPrms)
     End Function
 End Class

@@ -12,9 +12,9 @@ Public NotInheritable Class DbUtil
     ''' invariant name of My.Settings.OleDbInvariantName, any other SQL Server's.
     ''' </summary>
     Private Shared Function GetFactory(ByVal connectionString As String) As DbProviderFactory
-        Dim builder As New DbConnectionStringBuilder
-        builder.ConnectionString = connectionString
-        If builder.ContainsKey("Provider") Then
+        Dim oBuilder As New DbConnectionStringBuilder
+        oBuilder.ConnectionString = connectionString
+        If oBuilder.ContainsKey("Provider") Then
             Return DbProviderFactories.GetFactory(My.Settings.OleDbInvariantName)
         End If
         Return DbProviderFactories.GetFactory("System.Data.SqlClient")
@@ -24,28 +24,28 @@ Public NotInheritable Class DbUtil
     ''' A command on a new connection to sysParams(2); values go in as parameters @p0, @p1 ...
     ''' </summary>
     Private Shared Function CreateCommand(ByVal sysParams() As String, ByVal sql As String, ByVal values() As Object) As DbCommand
-        Dim factory As DbProviderFactory = GetFactory(sysParams(2))
-        Dim conn As DbConnection = factory.CreateConnection()
-        conn.ConnectionString = sysParams(2)
-        Dim cmd As DbCommand = conn.CreateCommand()
-        cmd.CommandText = sql
+        Dim oFactory As DbProviderFactory = GetFactory(sysParams(2))
+        Dim oConn As DbConnection = oFactory.CreateConnection()
+        oConn.ConnectionString = sysParams(2)
+        Dim oCmd As DbCommand = oConn.CreateCommand()
+        oCmd.CommandText = sql
         For i As Integer = 0 To values.Length - 1
-            Dim prm As DbParameter = cmd.CreateParameter()
-            prm.ParameterName = "@p" & i
-            prm.Value = If(values(i), DBNull.Value)
-            cmd.Parameters.Add(prm)
+            Dim oPrm As DbParameter = oCmd.CreateParameter()
+            oPrm.ParameterName = "@p" & i
+            oPrm.Value = IIf(values(i) Is Nothing, DBNull.Value, values(i))
+            oCmd.Parameters.Add(oPrm)
         Next
-        Return cmd
+        Return oCmd
     End Function
 
     Public Shared Function GetDataSetSql(ByVal sysParams() As String, ByVal sql As String, ByVal ParamArray values() As Object) As DataSet
-        Dim cmd As DbCommand = CreateCommand(sysParams, sql, values)
-        Using conn As DbConnection = cmd.Connection
-            Dim adapter As DbDataAdapter = GetFactory(sysParams(2)).CreateDataAdapter()
-            adapter.SelectCommand = cmd
-            Dim ds As New DataSet
-            adapter.Fill(ds)
-            Return ds
+        Dim oCmd As DbCommand = CreateCommand(sysParams, sql, values)
+        Using oConn As DbConnection = oCmd.Connection
+            Dim oAdapter As DbDataAdapter = GetFactory(sysParams(2)).CreateDataAdapter()
+            oAdapter.SelectCommand = oCmd
+            Dim mDS As New DataSet
+            oAdapter.Fill(mDS)
+            Return mDS
         End Using
     End Function
 
@@ -53,10 +53,10 @@ Public NotInheritable Class DbUtil
     ''' Returns the number of rows affected.
     ''' </summary>
     Public Shared Function ExecuteSql(ByVal sysParams() As String, ByVal sql As String, ByVal ParamArray values() As Object) As Integer
-        Dim cmd As DbCommand = CreateCommand(sysParams, sql, values)
-        Using conn As DbConnection = cmd.Connection
-            conn.Open()
-            Return cmd.ExecuteNonQuery()
+        Dim oCmd As DbCommand = CreateCommand(sysParams, sql, values)
+        Using oConn As DbConnection = oCmd.Connection
+            oConn.Open()
+            Return oCmd.ExecuteNonQuery()
         End Using
     End Function
 End Class

@@ -11,7 +11,6 @@ namespace CSI_ImageControl
         private Image m_Image;
         private Point m_Origin = Point.Empty;
         private double m_Zoom = 1.0;
-        private bool m_Stretch;
 
         public ImageControl()
         {
@@ -24,9 +23,6 @@ namespace CSI_ImageControl
             get { return m_Image; }
             set { m_Image = value; Invalidate(); }
         }
-
-        /// <summary>The picture shown while Image is empty.</summary>
-        public Image initialimage { get; set; }
 
         /// <summary>The point of the picture drawn at the control's top left corner.</summary>
         public Point Origin
@@ -41,14 +37,10 @@ namespace CSI_ImageControl
             set { m_Zoom = value > 0 ? value : 1.0; Invalidate(); }
         }
 
-        /// <summary>True draws the whole picture in the control's size.</summary>
-        public bool StretchImageToFit
-        {
-            get { return m_Stretch; }
-            set { m_Stretch = value; Invalidate(); }
-        }
-
-        // Settings the designer gives for panning and zooming by mouse; the stand-in draws only.
+        // Settings the designer gives (no initial image, no stretching, panning and zooming by
+        // mouse); the stand-in draws only.
+        public Image initialimage { get; set; }
+        public bool StretchImageToFit { get; set; }
         public MouseButtons PanButton { get; set; }
         public bool PanMode { get; set; }
         public bool ScrollbarsVisible { get; set; }
@@ -57,17 +49,11 @@ namespace CSI_ImageControl
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            Image image = m_Image ?? initialimage;
-            if (image == null) return;
+            if (m_Image == null) return;
             e.Graphics.InterpolationMode = InterpolationMode.HighQualityBicubic;
-            if (m_Stretch)
-            {
-                e.Graphics.DrawImage(image, ClientRectangle);
-                return;
-            }
-            e.Graphics.DrawImage(image, new RectangleF(
+            e.Graphics.DrawImage(m_Image, new RectangleF(
                 (float)(-m_Origin.X * m_Zoom), (float)(-m_Origin.Y * m_Zoom),
-                (float)(image.Width * m_Zoom), (float)(image.Height * m_Zoom)));
+                (float)(m_Image.Width * m_Zoom), (float)(m_Image.Height * m_Zoom)));
         }
     }
 }

@@ -1,6 +1,6 @@
 // Stand-in for Downloader.Core.Downloader, the file downloader component in RALTAREN's
 // MusicListen: it downloads FileURL to DownloadPath on a worker thread, raising progress as the
-// bytes arrive (through WebRequest, so Mono's http_proxy applies unless ProxyURL is set).
+// bytes arrive (through WebRequest, so Mono's http_proxy applies).
 using System;
 using System.ComponentModel;
 using System.IO;
@@ -19,7 +19,7 @@ namespace Downloader.Core
 
         public string FileURL { get; set; }
         public string DownloadPath { get; set; }
-        /// <summary>A proxy address to use instead of the system's, when set.</summary>
+        // The designer sets these to Nothing only.
         public string ProxyURL { get; set; }
         public string LoginUsername { get; set; }
         public string LoginPassword { get; set; }
@@ -46,8 +46,6 @@ namespace Downloader.Core
             try
             {
                 WebRequest request = WebRequest.Create(url);
-                if (!string.IsNullOrEmpty(ProxyURL)) request.Proxy = new WebProxy(ProxyURL);
-                if (!string.IsNullOrEmpty(LoginUsername)) request.Credentials = new NetworkCredential(LoginUsername, LoginPassword);
                 using (WebResponse response = request.GetResponse())
                 using (Stream input = response.GetResponseStream())
                 using (FileStream output = File.Create(path))

@@ -1,5 +1,6 @@
 // Stand-in for the enums of the csExWB browser control (namespace IfacesEnumsStructsClasses)
-// that RALTAREN's frmWeb and its designer use. Members are only those the program names.
+// that RALTAREN's frmWeb and its designer use. Members are only those the program names or the
+// stand-in raises.
 namespace IfacesEnumsStructsClasses
 {
     /// <summary>Text size of the page; the designer sets Medium.</summary>
@@ -14,15 +15,10 @@ namespace IfacesEnumsStructsClasses
         DOCHOSTUIDBLCLK_DEFAULT = 0
     }
 
-    /// <summary>Security of the loaded page, 0 to 6 as frmWeb.UpdateSecureLockIcon lists them.</summary>
+    /// <summary>Security of the loaded page, by the numbers frmWeb.UpdateSecureLockIcon tests.</summary>
     public enum SecureLockIconConstants
     {
         secureLockIconUnsecure = 0,
-        secureLockIconMixed = 1,
-        secureLockIconSecureUnknownBits = 2,
-        secureLockIconSecure40Bit = 3,
-        secureLockIconSecure56Bit = 4,
-        secureLockIconSecureFortezza = 5,
         secureLockIconSecure128Bit = 6
     }
 }
