@@ -37,7 +37,10 @@ Public Class MusicTests
         Return UiThread.Eval(Function() Main.tc1.TabPages.Cast(Of FormTabs.TabPage).Select(Function(t) TryCast(t.Form, frmMusic)).Where(Function(f) f IsNot Nothing).ToList)
     End Function
 
-    ''' <summary>音乐直达搜索, a search, and a double-click on the song named.</summary>
+    ''' <summary>
+    ''' 音乐直达搜索, a search, and a double-click on the song named; then waits until its address and
+    ''' lyric have been fetched, as a user is slower than the worker, which drops what comes meanwhile.
+    ''' </summary>
     Private Sub AddSong(ByVal word As String, ByVal song As String)
         UiThread.Run(Sub()
                          Click(List.Label2)
@@ -47,6 +50,8 @@ Public Class MusicTests
                          search.lvMusic.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = song).Selected = True
                          GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(search.lvMusic, {EventArgs.Empty})
                      End Sub)
+        Dim worker = CType(GetType(MusicListen).GetField("m_AsyncWorker", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(List), ComponentModel.BackgroundWorker)
+        Assert.True(UiThread.WaitFor(Function() Not worker.IsBusy))
     End Sub
 
     Private Function Cell(ByVal row As Integer, ByVal column As String) As String
@@ -79,7 +84,7 @@ Public Class MusicTests
     Public Sub SongWithoutLyric_SaysSo()
         AddSong("laoge", "山间小调")
         Assert.True(UiThread.WaitFor(Function() List.l5.Text = "没有找到歌词,可以尝试重新搜索音乐!"))
-        Assert.True(Playing)
+        Assert.True(UiThread.WaitFor(AddressOf Playing))
     End Sub
 
     <Fact>
@@ -105,42 +110,64 @@ Public Class MusicTests
     End Sub
 
     <Fact>
-    Public Sub StoppedSong_IsFollowedByTheNextRow_OrARandomOneWhenChosen()
-        AddSong("laoge", "湖边的月光")
-        AddSong("minyao", "操场上的风")
-        Assert.True(UiThread.WaitFor(AddressOf Playing))
-        UiThread.Run(Sub() List.MP.Ctlcontrols.stop())
-        Assert.True(UiThread.WaitFor(Function() List.DVList.CurrentCell.RowIndex = 1 AndAlso List.MP.playState = WMPPlayState.wmppsPlaying))
-        Assert.Equal("湖边的月光", Cell(1, "ListName"))
-        UiThread.Run(Sub() List.RadioButton2.Checked = True)
-        Assert.True(RALTAREN.My.MySettings.Default.Rand)
-        UiThread.Run(Sub() List.MP.Ctlcontrols.stop())
-        Assert.True(UiThread.WaitFor(AddressOf Playing))
-    End Sub
-
-    <Fact>
-    Public Sub PlayLink_PlaysTheSelectedRow_AndDeleteRemovesTheSelectedRowsAfterTheQuestion()
+    Public Sub SongThatEnds_IsFollowedByTheNextRow_OrByAnyRowWhenRandom()
         AddSong("laoge", "湖边的月光")
         AddSong("laoge", "山间小调")
+        ' 山间小调 is served 3 s long; when it ends by itself the next row plays.
+        Assert.True(UiThread.WaitFor(Function() List.MP.URL = "http://mp3.baidu.com/file/3.wma"))
+        Assert.True(UiThread.WaitFor(Function() List.DVList.CurrentCell.RowIndex = 1 AndAlso List.MP.URL.EndsWith("湖边的月光.mp3") AndAlso List.MP.playState = WMPPlayState.wmppsPlaying))
         UiThread.Run(Sub()
-                         List.DVList.CurrentCell = List.DVList.Rows(1).Cells(1)
+                         List.RadioButton2.Checked = True
+                         List.DVList.CurrentCell = List.DVList.Rows(0).Cells(1)
                          Click(List.LinkLabel1)
-                         Assert.Equal(1, List.DVList.CurrentCell.RowIndex)
                      End Sub)
-        Assert.True(UiThread.WaitFor(Function() List.MP.URL = "http://mp3.baidu.com/file/1.mp3"))
+        Assert.True(RALTAREN.My.MySettings.Default.Rand)
+        ' Random: 山间小调 plays again until the last row is drawn.
+        Assert.True(UiThread.WaitFor(Function() List.MP.URL.EndsWith(".wma")))
+        Assert.True(UiThread.WaitFor(Function() List.MP.URL.EndsWith("湖边的月光.mp3"), 60))
+    End Sub
+
+    ''' <summary>Chooses the rows as clicks with Ctrl held do; the last one becomes the current row.</summary>
+    Private Sub Choose(ByVal ParamArray rows() As Integer)
+        List.DVList.CurrentCell = List.DVList.Rows(rows.Last).Cells(1)
+        List.DVList.ClearSelection()
+        For Each r As Integer In rows
+            List.DVList.Rows(r).Selected = True
+        Next
+    End Sub
+
+    Private Function Names() As String()
+        Return UiThread.Eval(Function() List.DVList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("ListName").Value)).ToArray)
+    End Function
+
+    <Fact>
+    Public Sub PlayLink_PlaysTheSelectedRow_AndDeleteRemovesOnlyTheChosenRowsAfterTheQuestion()
+        AddSong("laoge", "湖边的月光")
+        AddSong("laoge", "春风里的笑")
+        AddSong("minyao", "操场上的风")
+        AddSong("laoge", "山间小调")
+        UiThread.Run(Sub()
+                         List.DVList.CurrentCell = List.DVList.Rows(3).Cells(1)
+                         Click(List.LinkLabel1)
+                         Assert.Equal(3, List.DVList.CurrentCell.RowIndex)
+                     End Sub)
+        Assert.True(UiThread.WaitFor(Function() List.MP.URL.EndsWith("湖边的月光.mp3")))
 
         UiThread.DialogAnswer = DialogResult.No
         UiThread.Run(Sub() Click(List.LinkLabel3))
-        Assert.Equal(2, Table.Rows.Count)
+        Assert.Equal(4, Table.Rows.Count)
         UiThread.DialogAnswer = DialogResult.Yes
         UiThread.Run(Sub()
-                         List.DVList.ClearSelection()
-                         List.DVList.Rows(0).Selected = True
+                         Choose(3)
                          Click(List.LinkLabel3)
-                         Assert.Equal(1, List.DVList.Rows.Count)
                      End Sub)
-        Assert.Equal("湖边的月光", Table.Rows(0)("MName").ToString)
-        Assert.Equal(1, Table.Rows.Count)
+        Assert.Equal({"山间小调", "操场上的风", "春风里的笑"}, Names)
+        UiThread.Run(Sub()
+                         Choose(0, 2)
+                         Click(List.LinkLabel3)
+                     End Sub)
+        Assert.Equal({"操场上的风"}, Names)
+        Assert.Equal("操场上的风", Assert.Single(Table.Rows.Cast(Of DataRow))("MName").ToString)
         Assert.Equal("您确定要删除所选的音乐吗？", UiThread.Messages.Last)
     End Sub
 

@@ -672,14 +672,14 @@ Public Class MusicListen
             Case WMPPlayState.wmppsStopped
                 If mIntPlay < DVList.Rows.Count - 1 Then
                     If My.Settings.Rand = True Then
-                        mIntPlay = (New Random).Next(0, DVList.Rows.Count - 1)
+                        mIntPlay = (New Random).Next(0, DVList.Rows.Count)
                     Else
                         mIntPlay = mIntPlay + 1
                     End If
                     PlayUrl(mIntPlay)
                 Else
                     If My.Settings.Rand = True Then
-                        mIntPlay = (New Random).Next(0, DVList.Rows.Count - 1)
+                        mIntPlay = (New Random).Next(0, DVList.Rows.Count)
                     Else
                         mIntPlay = 0
                     End If
@@ -813,10 +813,15 @@ Public Class MusicListen
             Exit Sub
         End If
         Try
+            ' The rows chosen are noted first: removing the current row selects the one above it.
+            Dim booChosen(DVList.Rows.Count - 1) As Boolean
+            For i As Integer = 0 To DVList.Rows.Count - 1
+                booChosen(i) = DVList.Rows(i).Selected
+            Next
             ' Walks backwards so RemoveAt does not shift rows still to be checked. myRow ends as
             ' the lowest deleted index.
             For i As Integer = DVList.Rows.Count - 1 To 0 Step -1
-                If DVList.Rows(i).Selected = True Then
+                If booChosen(i) = True Then
                     Dim strSql As String = "delete from TMUSIC where MID='" & DVList.Rows(i).Cells("ListID").Value.ToString.Replace("'", "''") & "' "
                     DBBase.AppDB.ExecuteSql(modBas.sysParams, strSql)
                     DVList.Rows.RemoveAt(i)

@@ -1,9 +1,12 @@
 // Stand-in for AxWMPLib.AxWindowsMediaPlayer, the media player control that RALTAREN's
 // MusicListen hosts as MP. It plays no sound: it keeps the address and the play state and shows
-// them as text, so the program's playlist and lyric timing run.
+// them as text, so the program's playlist and lyric timing run. Setting URL opens the media to
+// learn its size (see WMPControls): a local file's size on disk, a web address's Content-Length.
 using System;
 using System.ComponentModel;
 using System.Drawing;
+using System.IO;
+using System.Net;
 using System.Windows.Forms;
 using WMPLib;
 
@@ -32,6 +35,7 @@ namespace AxWMPLib
             set
             {
                 m_Url = value ?? "";
+                m_Controls.Length = MediaLength(m_Url);
                 Invalidate();
             }
         }
@@ -44,6 +48,23 @@ namespace AxWMPLib
         public WMPPlayState playState
         {
             get { return m_Controls.State; }
+        }
+
+        /// <summary>The media's size in bytes; -1 when it can't be opened.</summary>
+        private static long MediaLength(string url)
+        {
+            try
+            {
+                if (File.Exists(url)) return new FileInfo(url).Length;
+                using (WebResponse response = WebRequest.Create(url).GetResponse())
+                {
+                    return response.ContentLength;
+                }
+            }
+            catch (Exception)
+            {
+                return -1;
+            }
         }
 
         public void BeginInit()

@@ -9,9 +9,10 @@
 #     and "author:" lines, then posts, each "== name date time" and its lines); page k: <id>_<k>.shtml
 # http://www.google.cn/search?as_q=..&num=..  http://www.baidu.com/s?q1=..&rn=..  the documents of
 #     FOLDER/docs/*.txt (address line, title line, text) that hold every word of the query
-# http://mp3.baidu.com/m?word=..  the songs of the lists in FOLDER/music/songs.txt ("list|n|name|singer|format")
+# http://mp3.baidu.com/m?word=..  the songs of the lists in FOLDER/music/songs.txt ("list|n|name|singer|format|size")
 #     whose list name holds the word; /song/<n>.<format> their download list, /file/<n>.<format> the
-#     file FOLDER/music/<n>.<format>, /lrc?song=<name> the lyrics FOLDER/music/<n>.lrc (empty if none)
+#     file FOLDER/music/<n>.<format> padded with zero bytes to size, /lrc?song=<name> the lyrics
+#     FOLDER/music/<n>.lrc (empty if none)
 # /favicon.ico on any host: a blank icon; FOLDER/pages/<host><path> as it is; anything else: a page
 #     titled with its address.
 import argparse, html, os, re, struct
@@ -145,7 +146,7 @@ def songs():
 def music_list(word):
     out = [HEAD % ('百度MP3搜索_' + html.escape(word)), '</head><body>\n<table id=songs>\n']
     hits = [s for s in songs() if word and word in s[0]]
-    for lst, n, name, singer, fmt in hits:
+    for lst, n, name, singer, fmt, size in hits:
         song = 'http://mp3.baidu.com/song/%s.%s' % (n, fmt)
         out.append('<tr><td><a href="%s" title="baidumt,%s&amp;%s,%s,,">%s</a></td><td>%s</td><td>%s</td>'
                    % (song, name, singer, song, html.escape(name), html.escape(singer), fmt))
@@ -159,7 +160,7 @@ def music_list(word):
 
 
 def lyric(name):
-    for lst, n, song, singer, fmt in songs():
+    for lst, n, song, singer, fmt, size in songs():
         if song == name and os.path.isfile(os.path.join(DATA, 'music', n + '.lrc')):
             return '<item><geci>%s</geci></item>' % html.escape(read('music', n + '.lrc'), False)
     return ''
@@ -198,6 +199,8 @@ class Handler(BaseHTTPRequestHandler):
             elif os.path.isfile(os.path.join(DATA, 'music', name)):
                 with open(os.path.join(DATA, 'music', name), 'rb') as f:
                     body, kind = f.read(), 'application/octet-stream'
+                size = max([int(s[5]) for s in songs() if s[1] + '.' + s[4] == name] + [0])
+                body += b'\0' * (size - len(body))
             found = body is not None
         elif os.path.isfile(os.path.join(DATA, 'pages', host + path)) and '..' not in path:
             body = read('pages', host + path)
