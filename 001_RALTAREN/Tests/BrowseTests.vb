@@ -150,6 +150,7 @@ Public Class BrowseTests
         Go(address)
         Dim bar As InfoBar = Web().InfoBar1
         UiThread.Run(Sub()
+                         Assert.True(bar.LinkLabel2.Enabled AndAlso bar.LinkLabel3.Enabled)
                          If authorOnly Then bar.LinkLabel2_LinkClicked(Nothing, Nothing) Else bar.LinkLabel3_LinkClicked(Nothing, Nothing)
                      End Sub)
         Assert.True(UiThread.WaitFor(Function() bar.LinkLabel3.Text = "打开电子书( 完整版 )"))
@@ -179,7 +180,13 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
-    Public Sub EBook_OfASecondThreadInTheSameTab_HasItsOwnPosts_AndTheBarStaysOnTheBook()
+    Public Sub EBook_OfEachThreadInTheSameTab_AfterAFailedOne_HasItsOwnPosts_AndTheBarStaysOnTheBook()
+        ' The stand-in has no thread 404: its fetch fails and no book is made.
+        Go(Forum & "404.shtml")
+        Dim failed As InfoBar = Web().InfoBar1
+        UiThread.Run(Sub() failed.LinkLabel3_LinkClicked(Nothing, Nothing))
+        Dim worker = CType(GetType(InfoBar).GetField("m_AsyncWorker1", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(failed), ComponentModel.BackgroundWorker)
+        Assert.True(UiThread.WaitFor(Function() Not worker.IsBusy))
         MakeEBook(Forum & "1001.shtml", True)
         Dim bar As InfoBar = MakeEBook(Forum & "2002.shtml", True)
         Dim lz As String = IO.File.ReadAllText(bar.LinkLabel2.Tag.ToString)

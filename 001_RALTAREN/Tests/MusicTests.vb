@@ -125,6 +125,12 @@ Public Class MusicTests
         ' Random: 山间小调 plays again until the last row is drawn.
         Assert.True(UiThread.WaitFor(Function() List.MP.URL.EndsWith(".wma")))
         Assert.True(UiThread.WaitFor(Function() List.MP.URL.EndsWith("湖边的月光.mp3"), 60))
+        ' In order again, a song added on top is followed by the row under it.
+        UiThread.Run(Sub() List.RadioButton1.Checked = True)
+        AddSong("laoge", "山间小调")
+        Assert.True(UiThread.WaitFor(Function() List.DVList.CurrentCell.RowIndex = 0 AndAlso List.MP.URL.EndsWith(".wma")))
+        Assert.True(UiThread.WaitFor(Function() List.DVList.CurrentCell.RowIndex <> 0))
+        Assert.Equal(1, UiThread.Eval(Function() List.DVList.CurrentCell.RowIndex))
     End Sub
 
     ''' <summary>Chooses the rows as clicks with Ctrl held do; the last one becomes the current row.</summary>

@@ -124,8 +124,8 @@ Public Class InfoBar
             End If
         End Get
         Set(ByVal value As String)
-            ' A new thread starts from nothing, as the bar's first thread does: no text collected
-            ' and no book made.
+            ' A new thread starts from nothing, as the bar's first thread does: no text collected,
+            ' no book made and both links enabled.
             mType = ""
             mResult = ""
             strWebContent = ""
@@ -133,6 +133,8 @@ Public Class InfoBar
             intSubPage = 0
             intError = 0
             Me.PictureBox1.Tag = Nothing
+            Me.LinkLabel2.Enabled = True
+            Me.LinkLabel3.Enabled = True
             Me.LinkLabel3.Tag = value
         End Set
     End Property

@@ -125,6 +125,7 @@ Public Class MusicListen
     Public Sub PlayListStart()
         Try
             mRows = 0
+            mIntPlay = mRows
 
             getMusicTitle(DVList.Rows(mRows).Cells("ListName").Value.ToString, DVList.Rows(mRows).Cells("ListStatus").Value.ToString)
 
@@ -809,15 +810,16 @@ Public Class MusicListen
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Dim myRow As Integer = 0
+        ' The rows chosen are noted first: a song starting while the question is open, or
+        ' removing the current row, selects another row.
+        Dim booChosen(DVList.Rows.Count - 1) As Boolean
+        For i As Integer = 0 To DVList.Rows.Count - 1
+            booChosen(i) = DVList.Rows(i).Selected
+        Next
         If MsgBox("您确定要删除所选的音乐吗？", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "系统提示") <> vbYes Then
             Exit Sub
         End If
         Try
-            ' The rows chosen are noted first: removing the current row selects the one above it.
-            Dim booChosen(DVList.Rows.Count - 1) As Boolean
-            For i As Integer = 0 To DVList.Rows.Count - 1
-                booChosen(i) = DVList.Rows(i).Selected
-            Next
             ' Walks backwards so RemoveAt does not shift rows still to be checked. myRow ends as
             ' the lowest deleted index.
             For i As Integer = DVList.Rows.Count - 1 To 0 Step -1
