@@ -221,7 +221,9 @@ Public Class InfoBar
                     Me.LinkLabel2.Text = "打开电子书( 楼主版 )"
                     Exit Sub
                 End If
-                ' A "version" result ends the run without touching the labels.
+                ' A "version" result ends the run without touching the labels. No result (the fetch
+                ' threw or there was no address) ends it with both links usable again.
+                If e.Result Is Nothing Then Me.LinkLabel2.Enabled = True : Me.LinkLabel3.Enabled = True : Exit Sub
                 If e.Result.ToString = "version" Then Exit Sub
                 Dim strUrl As String = Me.LinkLabel3.Tag.ToString
                 Dim mHtml() As String
@@ -240,12 +242,14 @@ Public Class InfoBar
                             End If
                         End If
                         ' An empty field 0 on the first page counts as a failed fetch. A retry is
-                        ' requested only while fewer than four failures have been counted.
+                        ' requested only while fewer than four failures have been counted; its
+                        ' result is handled when it completes.
                         If mHtml(0).Trim = "" Then
                             intError = intError + 1
                             If intError > 3 Then
                             Else
                                 startRunBG1()
+                                Exit Sub
                             End If
                         Else
                         End If
@@ -341,9 +345,9 @@ Public Class InfoBar
             t_File = G_TEMP_PATH & ID & "\" & ID & ".html" '输出文件
             My.Computer.FileSystem.WriteAllText(t_File, strHTML, False, System.Text.Encoding.Default)
             ' The host must store its frmWeb in this control's Tag, or the navigation below fails
-            ' and is swallowed.
+            ' and is swallowed. This runs on the worker, so the browser is driven on its own thread.
             Dim f As frmWeb = Me.Tag
-            f.WB.Navigate(t_File)
+            f.Invoke(New Action(Of String)(AddressOf f.WB.Navigate), t_File)
             f.WB.Tag = t_File
         Catch ex As Exception
 

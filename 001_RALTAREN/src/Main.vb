@@ -1,8 +1,8 @@
 Public Class Main
 
     ''' <summary>
-    ''' Always saves as PNG, whatever extension theFile has. Returns True even when the clipboard
-    ''' holds no bitmap, and False only when an exception is thrown.
+    ''' Always saves as PNG, whatever extension theFile has. Returns True only when the clipboard
+    ''' held a bitmap and it was saved.
     ''' </summary>
     Public Function SaveScreen(ByVal theFile As String) As Boolean
 
@@ -14,6 +14,7 @@ Public Class Main
             System.Windows.Forms.Application.DoEvents()
 
             ' Copy the image from the clipboard...  
+            Dim booSaved As Boolean = False
             Dim iData As IDataObject
             iData = Clipboard.GetDataObject()
 
@@ -24,12 +25,13 @@ Public Class Main
                 iMap = CType(iData.GetData(GetType(System.Drawing.Bitmap)), System.Drawing.Bitmap)
 
                 iMap.Save(theFile, System.Drawing.Imaging.ImageFormat.Png)
-
+                iMap.Dispose()
+                booSaved = True
             End If
 
             ' Empty the clipboard...  
             Clipboard.SetDataObject(0)
-            Return True
+            Return booSaved
         Catch ex As Exception
             Return False
         End Try
@@ -198,7 +200,8 @@ Public Class Main
 
             Dim theFilename As String
             theFilename = makeup_Filename(Scr_num, Dir_Path, Prefix_fn, Subfix_fn)
-
+            ' Lets the minimizing reach the screen before the screen is grabbed.
+            Application.DoEvents()
             Cap_screen(theFilename, Subfix_fn)
 
             waitForCapFinished()

@@ -665,12 +665,14 @@ Public Class MusicListen
 
     ''' <summary>
     ''' Ticks every 333 ms. Any stopped state moves to another row: the next one in order, wrapping
-    ''' to row 0 after the last, or a random one when My.Settings.Rand is true.
+    ''' to row 0 after the last, or a random one when My.Settings.Rand is true. While the worker is
+    ''' busy, a row being fetched plays when its fetch completes, so no row is moved to.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles Timer1.Tick
         Select Case MP.playState
 
             Case WMPPlayState.wmppsStopped
+                If m_AsyncWorker.IsBusy Then Exit Select
                 If mIntPlay < DVList.Rows.Count - 1 Then
                     If My.Settings.Rand = True Then
                         mIntPlay = (New Random).Next(0, DVList.Rows.Count)
@@ -843,7 +845,7 @@ Public Class MusicListen
                 Next
 
                 If iCol > 0 Then
-                    DVList.CurrentCell = DVList.Rows(myRow - 1).Cells(iCol)
+                    DVList.CurrentCell = DVList.Rows(Math.Max(myRow - 1, 0)).Cells(iCol)
                 End If
             End If
         Catch ex As Exception

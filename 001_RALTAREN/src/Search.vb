@@ -38,12 +38,12 @@ Public Class Search
             Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
             Dim fWebContent As New ConetntDoWith.WebContent
 
-            e.Result = GetSourceHtml("http://www.google.cn/search?as_q=" & Uri.EscapeDataString(TextBoxKey.Text.Trim) & "&hl=zh-CN&newwindow=1&num=" & mCount & "&btnG=Google+%E6%90%9C%E7%B4%A2&as_epq=&as_oq=&as_eq=&lr=&cr=&as_ft=i&as_filetype=&as_qdr=all&as_occt=any&as_dt=i&as_sitesearch=&as_rights=")
+            e.Result = GetSourceHtml("http://www.google.cn/search?as_q=" & Uri.EscapeDataString(mKey) & "&hl=zh-CN&newwindow=1&num=" & mCount & "&btnG=Google+%E6%90%9C%E7%B4%A2&as_epq=&as_oq=&as_eq=&lr=&cr=&as_ft=i&as_filetype=&as_qdr=all&as_occt=any&as_dt=i&as_sitesearch=&as_rights=")
 
         Catch ex As Exception
             ' When the fetch throws here, e.Error stays Nothing and e.Result stays Nothing. The
-            ' completed handler's e.Result.ToString then throws, that error is swallowed, and the
-            ' page is not built.
+            ' completed handler's e.Result.ToString then throws, and its catch hides the progress
+            ' image.
             ShowStandardError(ex, "bwAsync1_DoWork")
         End Try
 
@@ -52,7 +52,9 @@ Public Class Search
         Try
             If (e.Error IsNot Nothing) Then
                 MessageBox.Show(e.Error.Message)
-            ElseIf e.Cancelled Then
+            ElseIf e.Cancelled Or m_AsyncWorker1.CancellationPending Then
+                ' A click made while this run was busy asked for a new search.
+                startRunBG1()
             Else
                 ' The time runs from the click to the end of the download and does not include
                 ' extraction.
@@ -76,7 +78,7 @@ Public Class Search
                 End If
             End If
         Catch ex As Exception
-
+            PictureBox2.Visible = False
         End Try
     End Sub
     Private Function shouResult() As Boolean
@@ -120,9 +122,7 @@ Public Class Search
             For i = 0 To ms.Count - 1
                 hTable = ms(i).Value
                 Dim mLinkResult As String = getLinkResult(hTable)
-                ' If mLinkResult is empty, IndexOf returns 0, so a Baidu table with no matching
-                ' link is always counted as shared.
-                If mGoogleResult.IndexOf(mLinkResult) > -1 Then
+                If mLinkResult <> "" AndAlso mGoogleResult.IndexOf(mLinkResult) > -1 Then
                     strReturn += hTable & "<br>"
                 End If
             Next
@@ -159,8 +159,8 @@ Public Class Search
     End Function
     Private Sub startRunBG1()
         Try
-            ' A click while this worker is still running only asks it to cancel. A new search
-            ' starts on a later click.
+            ' A click while this worker is still running asks it to cancel; the run then starts
+            ' again for the new key when it completes.
             If m_AsyncWorker1.IsBusy Then
                 m_AsyncWorker1.CancelAsync()
             Else
@@ -180,7 +180,7 @@ Public Class Search
         Try
             Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
             Dim fWebContent As New ConetntDoWith.WebContent
-            e.Result = GetSourceHtml("http://www.baidu.com/s?tn=baiduadv&q1=" & URLEncode(TextBoxKey.Text.Trim) & "&q2=&q3=&q4=&rn=" & mCount & "&lm=0&ct=0&ft=&q5=&q6=")
+            e.Result = GetSourceHtml("http://www.baidu.com/s?tn=baiduadv&q1=" & URLEncode(mKey) & "&q2=&q3=&q4=&rn=" & mCount & "&lm=0&ct=0&ft=&q5=&q6=")
 
         Catch ex As Exception
             ShowStandardError(ex, "bwAsync2_DoWork")
@@ -191,7 +191,8 @@ Public Class Search
         Try
             If (e.Error IsNot Nothing) Then
                 MessageBox.Show(e.Error.Message)
-            ElseIf e.Cancelled Then
+            ElseIf e.Cancelled Or m_AsyncWorker2.CancellationPending Then
+                startRunBG2()
             Else
                 mBaiduTimeResult = CLng((Now - mBaiduTime).TotalMilliseconds).ToString
                 mBaiduResult = e.Result.ToString
@@ -209,7 +210,7 @@ Public Class Search
                 End If
             End If
         Catch ex As Exception
-
+            PictureBox2.Visible = False
         End Try
     End Sub
     Private Function getBaiduResult(strContent As String) As String
@@ -268,6 +269,8 @@ Public Class Search
         Application.DoEvents()
         mGoogleResult = ""
         mBaiduResult = ""
+        ' The workers search for this key; they can't read the text box from their threads.
+        mKey = TextBoxKey.Text.Trim
 
         mGoogleTime = Now
         startRunBG1()

@@ -108,6 +108,7 @@ Public Class frmImageUpdate
                 SendKeys.Send("^V")
                 SendKeys.Send("%O")
                 mBooUpdate = True
+                Timer1.Enabled = False
                 Timer2.Enabled = True
             End If
         Catch ex As Exception

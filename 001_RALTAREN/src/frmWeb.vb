@@ -117,7 +117,7 @@ Public Class frmWeb
                 End If
             End If
             Me.Text = sText
-            AppManager.MainForm.Text = sText & " - 天涯电梯直达浏览器"
+            If mBooNow Then AppManager.MainForm.Text = sText & " - 天涯电梯直达浏览器"
             Try
                 'When a page has finished loading, update the tooltip on the corresponding tab
                 'with the new page title
@@ -126,7 +126,7 @@ Public Class frmWeb
                     If TypeOf oTab.Form Is frmWeb Then
 
                         Dim tmpWB As frmWeb = oTab.Form
-                        If tmpWB Is Tmp Then
+                        If tmpWB Is Me Then
 
                             AppManager.MainForm.ToolTip1.SetToolTip(oTab, WB.GetTitle(True))
                         End If
@@ -436,6 +436,7 @@ Public Class frmWeb
             ElseIf sUrl.ToLower.IndexOf("http://mp3.baidu.com/m?") > -1 Then
                 InfoBar1.Tag = Me
                 InfoBar1.Text = "当前电梯直达操作：可以一键下载当前页面所有音乐和直接点击试听和自动下载歌词"
+                InfoBar1.Link2Visual = False
                 InfoBar1.Link3Text = "下载当前所有音乐"
                 InfoBar1.Link3Visual = True
                 InfoBar1.Visible = True

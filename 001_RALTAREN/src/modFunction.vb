@@ -10,11 +10,11 @@ Module modFunction
                 If pNode Is Nothing Then
                     temp = ctlTree.Nodes.Add(rowChild(FieldName).ToString)
                     temp.Tag = tag & "|" & rowChild(FieldID).ToString
-                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag)
+                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
                 Else
                     temp = pNode.Nodes.Add(rowChild(FieldName).ToString)
                     temp.Tag = tag & "|" & rowChild(FieldID).ToString
-                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag)
+                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
                 End If
             Next
         End If
@@ -68,8 +68,7 @@ Module modFunction
         Dim i As Integer
         If lBox.Items.Count > 0 Then
             For i = 0 To lBox.Items.Count - 1
-                lBox.SelectedIndex = i
-                If strValue = lBox.Text Then
+                If strValue = lBox.GetItemText(lBox.Items(i)) Then
                     ename = True
                     Exit For
                 Else
@@ -206,7 +205,7 @@ OTHERLETTER:
                     GoTo NEXTLETTER
 
                 End If
-                strPart2 = Hex(Asc(strPart))
+                strPart2 = Hex(Asc(strPart)).PadLeft(2, "0"c)
                 If strPart2.Length > 4 Then strPart2 = strPart2.Substring(4)
 
                 URLLetter &= "%" & strPart2.Substring(0, 2)
@@ -249,7 +248,7 @@ NEXTLETTER:
     Public Function getMidString(ByVal strContent As String, ByVal strStart As String, ByVal strEnd As String) As String
         Dim strBack As String = ""
         Try
-            strBack = Mid(strContent, strContent.IndexOf(strStart) + strStart.Length + 1, strContent.IndexOf(strEnd) - strContent.IndexOf(strStart) - strStart.Length)
+            strBack = Mid(strContent, strContent.IndexOf(strStart) + strStart.Length + 1, strContent.IndexOf(strEnd, strContent.IndexOf(strStart) + strStart.Length) - strContent.IndexOf(strStart) - strStart.Length)
 
         Catch ex As Exception
 
@@ -337,7 +336,7 @@ NEXTLETTER:
         If strBack = "" Then
             strBack = "0"
         End If
-        Return Format(CSng(strBack), "0.00")
+        Return Format(CDec(strBack), "0.00")
     End Function
 
     Public Function getMonthBudget(ByVal strQuery As String) As String
@@ -352,7 +351,7 @@ NEXTLETTER:
         If strBack = "" Then
             strBack = "0"
         End If
-        Return Format(CSng(strBack), "0.00")
+        Return Format(CDec(strBack), "0.00")
     End Function
 
 End Module

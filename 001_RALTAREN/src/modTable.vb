@@ -11,7 +11,7 @@ Module modTable
             Dim strValue(4) As String
             strValue(0) = "SDD_COL〓" & SDD_COL
             strValue(1) = "SDD_VALUE〓" & SDD_VALUE
-            strValue(2) = "SDD_NAME〓" & EncryptContent(SDD_NAME, "ty2008")
+            strValue(2) = "SDD_NAME〓" & EncryptContent(SDD_NAME, My.Settings.DataKey)
             strValue(3) = "SDD_ORDER〓" & SDD_ORDER
             strValue(4) = "SDD_DESCRIPTION〓" & SDD_DESCRIPTION
 

@@ -37,7 +37,7 @@ Module modWeb
     End Function
 
     Public Function GetSourceHtml(ByVal SourcestrUrl As String) As String
-        Dim webResponse As System.Net.HttpWebResponse
+        Dim webResponse As System.Net.HttpWebResponse = Nothing
         Dim htmlStream As System.IO.Stream
         Dim htmlData As String = ""
         Try
@@ -51,6 +51,8 @@ Module modWeb
             htmlStream.Close()
         Catch ex As Exception
 
+        Finally
+            If webResponse IsNot Nothing Then webResponse.Close()
         End Try
         Return htmlData
     End Function
@@ -118,8 +120,8 @@ Module modWeb
         Dim response As System.Net.HttpWebResponse = Nothing
         Dim reader As System.IO.StreamReader = Nothing
         Dim encoding As System.Text.Encoding
-        encoding = System.Text.Encoding.GetEncoding(GetEncoding(url))
         Try
+            encoding = System.Text.Encoding.GetEncoding(GetEncoding(url))
             request = CType(System.Net.WebRequest.Create(url), System.Net.HttpWebRequest)
             request.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.2;)"
             request.Timeout = 20000
@@ -204,7 +206,7 @@ Module modWeb
                             Dim strT As String
                             If strL <> 0 Then
                                 strT = getCleanText(strS)
-                                If strT.IndexOf("分页链接：") = -1 And strT.IndexOf("站内搜索") = -1 And strT.ToLower.IndexOf("font-family:") Then
+                                If strT.IndexOf("分页链接：") = -1 And strT.IndexOf("站内搜索") = -1 And strT.ToLower.IndexOf("font-family:") = -1 Then
                                     Dim strDateTime As String = getDateTimeText(strT)
                                     If strDateTime.Trim <> "" Then
                                         strT = strT.Replace(strDateTime, strDateTime & "▓")
@@ -248,7 +250,8 @@ Module modWeb
                     ElseIf url.ToLower.IndexOf(".tianya.cn") > -1 Then
                         strType = "tianya.cn"
                         strContent = GetSource(url)
-                        Dim strHomeUrl As String = url.Replace("http://", "")
+                        ' The "/" added ends a host given without a path.
+                        Dim strHomeUrl As String = url.Replace("http://", "") & "/"
                         strHomeUrl = "http://" & Left(strHomeUrl, strHomeUrl.IndexOf("/")) & "/"
                         strContent = strContent.Replace("href=""/", " target='_blank' href=""" & strHomeUrl)
                         strContent = clearTYAD(strContent)
@@ -303,7 +306,7 @@ Module modWeb
         Dim startstring As String = "<!--开始顶通栏广告-->"
         Dim endstring As String = "<!--结束顶通栏广告-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -312,7 +315,7 @@ Module modWeb
         startstring = "<!--帖子列表顶部文字链广告开始-->"
         endstring = "<!--帖子列表顶部文字链广告结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -322,7 +325,7 @@ Module modWeb
         startstring = "<!--文字链广告区开始-->"
         endstring = "<!--文字链广告区结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -331,7 +334,7 @@ Module modWeb
         startstring = "<!--开始广告置顶文字-->"
         endstring = "<!--结束广告置顶文字-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -339,7 +342,7 @@ Module modWeb
         startstring = "<!--Google搜索条开始-->"
         endstring = "<!--Google搜索条结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -348,7 +351,7 @@ Module modWeb
         startstring = "<!--右侧广告1开始-->"
         endstring = "<!--右侧广告1结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -356,7 +359,7 @@ Module modWeb
         startstring = "<!--右侧广告2开始-->"
         endstring = "<!--右侧广告2结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -364,7 +367,7 @@ Module modWeb
         startstring = "<!--右侧广告3开始-->"
         endstring = "<!--右侧广告3结束-->"
         If strContent.IndexOf(startstring) > -1 Then
-            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring), strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length + 1)
+            Dim strtemparea As String = Mid(strContent, strContent.IndexOf(startstring) + 1, strContent.IndexOf(endstring) - strContent.IndexOf(startstring) + endstring.Length)
             If strtemparea.Trim <> "" Then
                 strContent = strContent.Replace(strtemparea, "")
             End If
@@ -413,8 +416,8 @@ Module modWeb
 
             Dim I As Integer = matches.Count - 1
 
-
-            strContent = matches(I).Value.Replace("href=", "").Replace(">", "")
+            ' A bare address, with no href, is the link itself.
+            If I > -1 Then strContent = matches(I).Value.Replace("href=", "").Replace(">", "")
         End If
         Return strContent
     End Function
@@ -468,7 +471,7 @@ Module modWeb
             Next
         End If
 
-        strText = strText.ToUpper.Replace("<TITLE>", "").Replace("</TITLE>", "")
+        strText = Regex.Replace(strText, "</?TITLE>", "", RegexOptions.IgnoreCase)
 
         Return strText
     End Function

@@ -89,6 +89,22 @@ Public Class DBBaseTests
     End Sub
 
     <Fact>
+    Public Sub ClientsAskingAtOnceNeverGetTheSameID()
+        Dim sp As String() = NewDb()
+        IDGenerator.GenerateID(sp, "MID")
+        Dim ids As New Concurrent.ConcurrentBag(Of String)
+        ' A client that loses the race gets an error instead of an ID.
+        Threading.Tasks.Parallel.For(0, 40, Sub(i)
+                                                 Try
+                                                     ids.Add(IDGenerator.GenerateID(sp, "MID"))
+                                                 Catch ex As ACException
+                                                 End Try
+                                             End Sub)
+        Assert.NotEmpty(ids)
+        Assert.Equal(ids.Count, ids.Distinct.Count)
+    End Sub
+
+    <Fact>
     Public Sub FailedCounterUpdateRaisesTheShippedMessage()
         Dim sp As String() = NewDb()
         AppDB.ExecuteSql(sp, "CREATE TRIGGER KeepTIDF BEFORE UPDATE ON TIDF BEGIN SELECT RAISE(IGNORE); END")

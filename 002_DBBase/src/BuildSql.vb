@@ -199,7 +199,7 @@ Public Class BuildSql
             whereSql.Append("=")
             whereSql.Append(GetFieldValue(fld.FldDataType, fld.FldValue.ToString, ""))
         Next
-        whereSql.Remove(0, 5)
+        If whereSql.Length > 0 Then whereSql.Remove(0, 5)
         Return whereSql.ToString.Trim
     End Function
 

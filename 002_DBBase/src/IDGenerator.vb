@@ -24,6 +24,9 @@ Public Class IDGenerator
         Dim strSql As String = "UPDATE TIDF"
         strSql += " SET IDF_VALUE  = {0} "
         strSql += " WHERE IDF_COL = '{1}' "
+        ' Only the value that was read is moved on: a client that read it at the same time then
+        ' changes no row and gets the error below instead of the same ID.
+        strSql += " AND IDF_VALUE + IDF_STEP = {0} "
         strSql = String.Format(strSql, Sequence, Replace(ColID, "'", "''"))
 
         Select Case SysParams(6)

@@ -7,7 +7,7 @@ Imports System.Text.RegularExpressions
 Public Module ContentAPP
 
     Public Function GetSourceHtml(ByVal SourcestrUrl As String) As String
-        Dim webResponse As System.Net.HttpWebResponse
+        Dim webResponse As System.Net.HttpWebResponse = Nothing
         Dim htmlStream As System.IO.Stream
         Dim htmlData As String = ""
         Try
@@ -21,6 +21,8 @@ Public Module ContentAPP
             htmlStream.Close()
         Catch ex As Exception
 
+        Finally
+            If webResponse IsNot Nothing Then webResponse.Close()
         End Try
         Return htmlData
     End Function
@@ -31,7 +33,7 @@ Public Module ContentAPP
             Dim matches As MatchCollection = New Regex("<TITLE>.*?</TITLE>", RegexOptions.IgnoreCase).Matches(strContent)
             If matches.Count > 0 Then strText = matches(0).Value
         End If
-        strText = strText.ToUpper.Replace("<TITLE>", "").Replace("</TITLE>", "")
+        strText = Regex.Replace(strText, "</?TITLE>", "", RegexOptions.IgnoreCase)
         Return strText
     End Function
 
@@ -75,7 +77,8 @@ Public Module ContentAPP
     Public Function getReLink(ByVal strContent As String) As String
         If strContent.Trim <> "" Then
             Dim matches As MatchCollection = New Regex("href=.*?>", RegexOptions.IgnoreCase).Matches(strContent)
-            strContent = matches(matches.Count - 1).Value.Replace("href=", "").Replace(">", "")
+            ' A bare address, with no href, is the link itself.
+            If matches.Count > 0 Then strContent = matches(matches.Count - 1).Value.Replace("href=", "").Replace(">", "")
         End If
         Return strContent
     End Function
@@ -152,7 +155,7 @@ Public Module ContentAPP
     Public Function getMidString(ByVal strContent As String, ByVal strStart As String, ByVal strEnd As String) As String
         Dim strBack As String = ""
         Try
-            strBack = Mid(strContent, strContent.IndexOf(strStart) + strStart.Length + 1, strContent.IndexOf(strEnd) - strContent.IndexOf(strStart) - strStart.Length)
+            strBack = Mid(strContent, strContent.IndexOf(strStart) + strStart.Length + 1, strContent.IndexOf(strEnd, strContent.IndexOf(strStart) + strStart.Length) - strContent.IndexOf(strStart) - strStart.Length)
         Catch ex As Exception
 
         End Try

@@ -257,8 +257,8 @@ Public Class WebContent
             ' built before the exception.
             cachefile_name = "error"
         End Try
-        ' "◆" separates the returned fields, so it is replaced with "◇" in post content to keep
-        ' the field count at nine.
+        ' "◆" separates the returned fields, so it is replaced with "◇" in post content and the
+        ' title to keep the field count at nine.
         If strWebDesign.IndexOf("◆") > -1 Then
             strWebDesign = strWebDesign.Replace("◆", "◇")
         End If
@@ -266,6 +266,7 @@ Public Class WebContent
         If strWebDesign_Next.IndexOf("◆") > -1 Then
             strWebDesign_Next = strWebDesign_Next.Replace("◆", "◇")
         End If
+        returntitle = returntitle.Replace("◆", "◇")
         Return cachefile_name & "◆" & cachefolder & "◆" & strWebDesign & "◆" & url & "◆" & tempString & "◆" & returntitle & "◆" & strHostUrl & "◆" & strnextPage & "◆" & strWebDesign_Next
     End Function
 End Class

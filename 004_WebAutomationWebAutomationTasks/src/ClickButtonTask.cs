@@ -16,13 +16,14 @@ namespace WebAutomation.WebAutomationTasks
             int retryReload = 500;
             bool loadFinished = false;
             string strRet = "";
+            WebBrowserDocumentCompletedEventHandler onLoaded = delegate(object sender, WebBrowserDocumentCompletedEventArgs e)
+            {
+                loadFinished = true;
+            };
             try
             {
                 // Subscribed before the click so that a fast load still sets the flag.
-                browser.DocumentCompleted += delegate(object sender, WebBrowserDocumentCompletedEventArgs e)
-                {
-                    loadFinished = true;
-                };
+                browser.DocumentCompleted += onLoaded;
                 // Only input elements pass this cast; a button element throws and the catch
                 // reports it.
                 HTMLInputElementClass btnHtml = (HTMLInputElementClass)btn.DomElement;
@@ -41,6 +42,10 @@ namespace WebAutomation.WebAutomationTasks
             catch (Exception ex)
             {
                 strRet = ex.ToString();
+            }
+            finally
+            {
+                if (browser != null) browser.DocumentCompleted -= onLoaded;
             }
             return strRet;
 

@@ -17,16 +17,17 @@ namespace WebAutomation.WebAutomationTasks
             int nRetryCount = 500;
             bool loadFinished = false;
             string strRet = "";
+            WebBrowserDocumentCompletedEventHandler onLoaded = delegate(object sender, WebBrowserDocumentCompletedEventArgs e)
+            {
+                loadFinished = true;
+            };
             
             try
             {
                 
-                // The handler is added on every call and never removed, so handlers pile up on a
-                // reused browser.
-                browser.DocumentCompleted += delegate(object sender, WebBrowserDocumentCompletedEventArgs e)
-                {
-                    loadFinished = true;
-                };
+                // The handler is removed again when the call ends, so none pile up on a reused
+                // browser.
+                browser.DocumentCompleted += onLoaded;
 
                 browser.Navigate(urlToLoad);
 
@@ -38,12 +39,15 @@ namespace WebAutomation.WebAutomationTasks
                     Application.DoEvents();
                     nRetryCount--;
                 }
-                // Reported even when the wait ran out before the page finished loading.
-                strRet = string.Format("Navigated to {0}", urlToLoad);
+                strRet = string.Format(loadFinished ? "Navigated to {0}" : "Navigation to {0} did not finish loading", urlToLoad);
             }
             catch (Exception ex)
             {
                 strRet = ex.ToString();
+            }
+            finally
+            {
+                if (browser != null) browser.DocumentCompleted -= onLoaded;
             }
             return strRet;
 

@@ -86,6 +86,11 @@ def thread_page(host, path):
         out.append('<div class=pages>分页链接：%s <a href=%s%s.shtml>首页</a>\n'
                    '[<a style=text-decoration:underline; href="reply.asp?idArticle=%s">回复此帖</a>]</div>\n'
                    % (nums, folder, tid, tid))
+    else:
+        # One page: the block holds only the reply link, a full address once the program has
+        # completed its href="/...
+        out.append('<div class=pages>分页链接： [<a style=text-decoration:underline; href="%s%s.shtml">回复此帖</a>]</div>\n'
+                   % (folder, tid))
     out.append('<div class=search>网页搜索 | 站内搜索</div>\n</body></html>\n')
     return ''.join(out)
 

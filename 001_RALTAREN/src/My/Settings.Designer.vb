@@ -329,6 +329,15 @@ Namespace My
                 Me("MusicFolder") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("ty2008")>  _
+        Public ReadOnly Property DataKey() As String
+            Get
+                Return CType(Me("DataKey"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
