@@ -39,6 +39,8 @@ Public Class Search
             Dim fWebContent As New ConetntDoWith.WebContent
 
             e.Result = GetSourceHtml("http://www.google.cn/search?as_q=" & Uri.EscapeDataString(mKey) & "&hl=zh-CN&newwindow=1&num=" & mCount & "&btnG=Google+%E6%90%9C%E7%B4%A2&as_epq=&as_oq=&as_eq=&lr=&cr=&as_ft=i&as_filetype=&as_qdr=all&as_occt=any&as_dt=i&as_sitesearch=&as_rights=")
+            ' A click during the download asked for a new search: this result is not used.
+            If worker.CancellationPending Then e.Cancel = True
 
         Catch ex As Exception
             ' When the fetch throws here, e.Error stays Nothing and e.Result stays Nothing. The
@@ -52,7 +54,7 @@ Public Class Search
         Try
             If (e.Error IsNot Nothing) Then
                 MessageBox.Show(e.Error.Message)
-            ElseIf e.Cancelled Or m_AsyncWorker1.CancellationPending Then
+            ElseIf e.Cancelled Then
                 ' A click made while this run was busy asked for a new search.
                 startRunBG1()
             Else
@@ -181,6 +183,7 @@ Public Class Search
             Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
             Dim fWebContent As New ConetntDoWith.WebContent
             e.Result = GetSourceHtml("http://www.baidu.com/s?tn=baiduadv&q1=" & URLEncode(mKey) & "&q2=&q3=&q4=&rn=" & mCount & "&lm=0&ct=0&ft=&q5=&q6=")
+            If worker.CancellationPending Then e.Cancel = True
 
         Catch ex As Exception
             ShowStandardError(ex, "bwAsync2_DoWork")
@@ -191,7 +194,7 @@ Public Class Search
         Try
             If (e.Error IsNot Nothing) Then
                 MessageBox.Show(e.Error.Message)
-            ElseIf e.Cancelled Or m_AsyncWorker2.CancellationPending Then
+            ElseIf e.Cancelled Then
                 startRunBG2()
             Else
                 mBaiduTimeResult = CLng((Now - mBaiduTime).TotalMilliseconds).ToString
