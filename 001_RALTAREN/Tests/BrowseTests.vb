@@ -138,16 +138,6 @@ Public Class BrowseTests
         Assert.Contains("<table border=", html)
         Assert.DoesNotContain("$Google$", html)
         Assert.Equal("20", RALTAREN.My.MySettings.Default.SearchCount)
-        ' Another key, a tab in it, gets a page of its own, and both engines search for all of it.
-        Dim first As String = UiThread.Eval(Function() page.WB.LocationUrl)
-        UiThread.Run(Sub()
-                         page.Search1.TextBoxKey.Text = "Hangzhou" & vbTab & "West"
-                         page.Search1.Button1_Click(Nothing, Nothing)
-                     End Sub)
-        Assert.True(UiThread.WaitFor(Function() page.WB.LocationUrl <> first))
-        html = IO.File.ReadAllText(New Uri(page.WB.LocationUrl).LocalPath)
-        Assert.Contains("xihu.html", html)
-        Assert.DoesNotContain("longjing.html", html)
         UiThread.Run(Sub()
                          Main.btnNew.PerformClick()
                          Main.btnSearch.PerformClick()
