@@ -34,8 +34,8 @@ Public Class BuildSql
         Dim conditionString As String = ""
         Dim WhereString As String = ""
 
-        For Each conitm As ConditionItem In conCol
-            WhereString = BuildSqlWhereByConditionItem(sysParams, conitm)
+        For Each conItem As ConditionItem In conCol
+            WhereString = BuildSqlWhereByConditionItem(sysParams, conItem)
             If WhereString.Trim = "=" Then WhereString = " 1=1 "
             conditionString += WhereString
         Next
@@ -98,8 +98,8 @@ Public Class BuildSql
     ''' <remarks></remarks>
     Private Shared Function GetRightBracket(ByVal rightBracket As RightBracketOp) As String
         Dim rightBracketString As String = ""
-        Dim rBracket As Int32 = Convert.ToInt32(rightBracket)
-        For i As Int32 = 0 To rBracket - 1
+        Dim rightBracketNumber As Int32 = Convert.ToInt32(rightBracket)
+        For i As Int32 = 0 To rightBracketNumber - 1
             rightBracketString += ")"
         Next
         Return " " & rightBracketString & " "
@@ -112,15 +112,15 @@ Public Class BuildSql
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function GetLogicString(ByVal logicOp As LogicOp) As String
-        Dim Logicstr As String = ""
+        Dim logicString As String = ""
         Select Case logicOp
             Case LogicOp.And
-                Logicstr = " AND "
+                logicString = " AND "
             Case LogicOp.Or
-                Logicstr = "  OR "
+                logicString = "  OR "
         End Select
 
-        Return Logicstr
+        Return logicString
     End Function
 
     ''' <summary>
@@ -130,31 +130,31 @@ Public Class BuildSql
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function GetCompareString(ByVal compareOp As CompareOp) As String
-        Dim Comparestr As String = ""
+        Dim compareString As String = ""
         Select Case compareOp
-            Case CompareOp.equal
-                Comparestr = " = "
+            Case CompareOp.Equal
+                compareString = " = "
             Case CompareOp.GreaterThan
-                Comparestr = " > "
+                compareString = " > "
             Case CompareOp.GreaterThanEqual
-                Comparestr = " >= "
+                compareString = " >= "
             Case CompareOp.LessThan
-                Comparestr = " < "
+                compareString = " < "
             Case CompareOp.LessThanEqual
-                Comparestr = " <= "
+                compareString = " <= "
             Case CompareOp.Like
-                Comparestr = " LIKE "
+                compareString = " LIKE "
             Case CompareOp.NotLike
-                Comparestr = " NOT LIKE "
+                compareString = " NOT LIKE "
             Case CompareOp.NotEqual
-                Comparestr = " != "
+                compareString = " != "
             Case CompareOp.In
-                Comparestr = " IN "
+                compareString = " IN "
             Case CompareOp.NotIn
-                Comparestr = " Not IN "
+                compareString = " Not IN "
         End Select
 
-        Return Comparestr
+        Return compareString
     End Function
 
     ''' <summary>

@@ -15,8 +15,7 @@ Public Class IDGenerator
                 Return DbUtil.GetDataSetSql(SysParams, strSql)
             Case Else '通过webService
                 My.Settings.DBBase_localhost_WebService = SysParams(7)
-                Dim WebSrv As New localhost.WebService
-                Return WebSrv.GetDataSetSql(SysParams, strSql)
+                Return New localhost.WebService().GetDataSetSql(SysParams, strSql)
         End Select
     End Function
 
@@ -36,8 +35,7 @@ Public Class IDGenerator
                 End If
             Case Else '通过webService
                 My.Settings.DBBase_localhost_WebService = SysParams(7)
-                Dim WebSrv As New localhost.WebService
-                If WebSrv.ExecuteSql(SysParams, strSql) <> 1 Then
+                If New localhost.WebService().ExecuteSql(SysParams, strSql) <> 1 Then
                     Throw New ACException(SysParams, "01.001.00008")
                 End If
         End Select
@@ -51,7 +49,7 @@ Public Class IDGenerator
         Dim strID As String = String.Empty
 
         Dim sequence As Integer = 1
-        Dim strLength As Integer = 4
+        Dim intLength As Integer = 4
         Dim StepValue As Integer = 1 '步长
 
         ds = GetColIDData(SysParams, ColID)
@@ -61,7 +59,7 @@ Public Class IDGenerator
                 strPrefix = .Item("IDF_PREFIX").ToString.Trim
                 strSuffix = .Item("IDF_SUFFIX").ToString.Trim
                 StepValue = Convert.ToInt32(.Item("IDF_STEP").ToString.Trim)
-                strLength = Convert.ToInt32(.Item("IDF_LENGTH").ToString.Trim)
+                intLength = Convert.ToInt32(.Item("IDF_LENGTH").ToString.Trim)
                 sequence = Convert.ToInt32(.Item("IDF_VALUE").ToString.Trim)
 
                 UpdateData(SysParams, ColID, sequence + StepValue)
@@ -73,7 +71,7 @@ Public Class IDGenerator
             strID += strPrefix.Trim
         End If
 
-        strID += (sequence + StepValue).ToString.PadLeft(strLength, "0"c)
+        strID += (sequence + StepValue).ToString.PadLeft(intLength, "0"c)
 
         If strSuffix.Trim <> "" Then
             strID += strSuffix.Trim

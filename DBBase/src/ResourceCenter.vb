@@ -26,11 +26,11 @@ Public NotInheritable Class ResourceCenter
             Return "The error resource file is not found!"
         End If
 
-        Dim assemblyNa As AssemblyName
-        assemblyNa = AssemblyName.GetAssemblyName(fileName)
-        Dim myAss As Assembly
-        myAss = [Assembly].Load(assemblyNa)
-        Dim rm As New ResourceManager(clsName, myAss)
+        Dim asmName As AssemblyName
+        asmName = AssemblyName.GetAssemblyName(fileName)
+        Dim errAssembly As Assembly
+        errAssembly = [Assembly].Load(asmName)
+        Dim rm As New ResourceManager(clsName, errAssembly)
         Dim errMesg As String
 
         errMesg = rm.GetString(errorCode)
@@ -60,11 +60,11 @@ Public NotInheritable Class ResourceCenter
             Return "The error resource file is not found!"
         End If
 
-        Dim assemblyNa As AssemblyName
-        assemblyNa = AssemblyName.GetAssemblyName(fileName)
-        Dim myAss As Assembly
-        myAss = [Assembly].Load(assemblyNa)
-        Dim rm As New ResourceManager(clsName, myAss)
+        Dim asmName As AssemblyName
+        asmName = AssemblyName.GetAssemblyName(fileName)
+        Dim errAssembly As Assembly
+        errAssembly = [Assembly].Load(asmName)
+        Dim rm As New ResourceManager(clsName, errAssembly)
 
         Dim errCode As String = String.Empty
         Dim errMesg As String = String.Empty
@@ -73,13 +73,12 @@ Public NotInheritable Class ResourceCenter
         Dim beginCode As String = "02.001."
 
         For i As Integer = 1 To 99
-            errCode = (CDbl("00000") + i).ToString("00000")
-            errCode = beginCode + errCode.Substring(IIf(5 > errCode.Length, 0, errCode.Length - 5))
+            errCode = beginCode + i.ToString("00000")
             errMesg = rm.GetString(errCode)
             If errMesg Is Nothing OrElse errMesg = "" Then
                 errMesg = "The error code is not fount!"
             End If
-            sbErrorCode.Append("var _ERROR_" & errCode.Substring(IIf(5 > errCode.Length, 0, errCode.Length - 5)) & " = '" & errMesg & "';" & vbLf)
+            sbErrorCode.Append("var _ERROR_" & Right(errCode, 5) & " = '" & errMesg & "';" & vbLf)
         Next
         Return sbErrorCode.ToString
     End Function

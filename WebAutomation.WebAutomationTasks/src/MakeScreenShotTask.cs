@@ -10,7 +10,6 @@ namespace WebAutomation.WebAutomationTasks
         public string Execute(WebBrowser browser, string baseDir, string pictureName)
         {
             Rectangle frame = new Rectangle();
-            frame.Offset(0, 0);
             // Only the visible window size is used, so content below the scroll area is not
             // captured.
             frame.Size = browser.Document.Window.Size;

@@ -18,9 +18,9 @@ namespace WebAutomation.WebAutomationTasks
             try
             {
                 // The cast fails for anything but an input element.
-                HTMLInputElementClass elementToClick = (HTMLInputElementClass) radioToSelect.DomElement;
+                HTMLInputElementClass radioHtml = (HTMLInputElementClass) radioToSelect.DomElement;
                 // Checking one radio button unchecks the others in the same group.
-                elementToClick.@checked = true;
+                radioHtml.@checked = true;
             }
             catch (Exception ex)
             {

@@ -72,7 +72,7 @@ namespace FormTabs
             form.Dock = DockStyle.Fill;
             form.Visible = false;
             form.TextChanged += page.FormTextChanged;
-            form.FormClosed += FormClosed;
+            form.FormClosed += PageFormClosed;
             page.Owner = this;
             m_Content.Controls.Add(form);
             m_Headers.Controls.Add(page);
@@ -82,7 +82,7 @@ namespace FormTabs
         {
             page.Owner = null;
             page.Form.TextChanged -= page.FormTextChanged;
-            page.Form.FormClosed -= FormClosed;
+            page.Form.FormClosed -= PageFormClosed;
             m_Headers.Controls.Remove(page);
             m_Content.Controls.Remove(page.Form);
             if (page == m_Selected)
@@ -90,7 +90,7 @@ namespace FormTabs
         }
 
         /// <summary>A form that closes itself takes its page with it.</summary>
-        private void FormClosed(object sender, FormClosedEventArgs e)
+        private void PageFormClosed(object sender, FormClosedEventArgs e)
         {
             TabPage page = m_Pages[(Form)sender];
             if (page != null) m_Pages.Drop(page);

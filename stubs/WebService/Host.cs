@@ -17,12 +17,12 @@ public class Host : MarshalByRefObject
     /// <summary>Runs one request in the ASP.NET application; returns the status, headers and body.</summary>
     public byte[] Process(string verb, string path, string query, string[] headers, byte[] body, out int status, out string[] responseHeaders)
     {
-        var wr = new Request(path.TrimStart('/'), query, verb, headers, body);
-        HttpRuntime.ProcessRequest(wr);
-        wr.Done.WaitOne();
-        status = wr.Status;
-        responseHeaders = wr.ResponseHeaders.ToArray();
-        return wr.Output.ToArray();
+        var request = new Request(path.TrimStart('/'), query, verb, headers, body);
+        HttpRuntime.ProcessRequest(request);
+        request.Done.WaitOne();
+        status = request.Status;
+        responseHeaders = request.ResponseHeaders.ToArray();
+        return request.Output.ToArray();
     }
 
     public static void Main(string[] args)
