@@ -127,7 +127,7 @@ Public Class InfoBar
             ' A new thread starts from nothing, as the bar's first thread does: no text collected,
             ' no book made and both links enabled.
             mType = ""
-            mResult = ""
+            mTitle = ""
             strWebContent = ""
             strWebContentLY = ""
             intSubPage = 0
@@ -148,8 +148,7 @@ Public Class InfoBar
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            Dim strlink1txt As String = Me.LinkLabel1.Text
-            Select Case strlink1txt
+            Select Case Me.LinkLabel1.Text
                 Case Is = "只看楼主"
 
             End Select
@@ -160,8 +159,7 @@ Public Class InfoBar
 
     Public Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
         Try
-            Dim strlink1txt As String = Me.LinkLabel3.Text
-            Select Case strlink1txt
+            Select Case Me.LinkLabel3.Text
                 Case Is = "生成电子书"
                     Me.LinkLabel3.Enabled = False
                     Me.LinkLabel2.Enabled = False
@@ -186,16 +184,14 @@ Public Class InfoBar
     End Sub
     Public mUrl As String = ""
     Dim mType As String = ""
-    Dim mResult As String = ""
+    Dim mTitle As String = ""
     Private Sub bwAsync1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try
-            Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
             ' An empty mType fetches the page at LinkLabel3.Tag; any other value builds the e-book
             ' from the text collected so far.
             If mType = "" Then
                 If LinkLabel3.Tag IsNot Nothing Then
-                    Dim mWebCOntnt As New ConetntDoWith.WebContent
-                    e.Result = mWebCOntnt.dowithContent(LinkLabel3.Tag.ToString, "")
+                    e.Result = New ConetntDoWith.WebContent().dowithContent(LinkLabel3.Tag.ToString, "")
                 End If
             Else
                 e.Result = make_eBook()
@@ -269,7 +265,7 @@ Public Class InfoBar
                             Me.Label1.Text = " 电梯上升至楼顶，正在生成电子书，请稍等.... " & intSubPage.ToString & " 楼"
                             ' This lets the status text repaint before the next run starts.
                             Application.DoEvents()
-                            mResult = mHtml(5)
+                            mTitle = mHtml(5)
                             ' strUrl is the URL of the last crawled page, because LinkLabel3.Tag
                             ' is moved to each next-page URL.
                             mUrl = strUrl
@@ -295,50 +291,50 @@ Public Class InfoBar
             Dim ID As String = getUrlHashValue(Me.LinkLabel3.Tag.ToString)
             If Not IO.Directory.Exists(Application.StartupPath & "\Txt\") Then IO.Directory.CreateDirectory(Application.StartupPath & "\Txt\")
             Dim t_File As String = ""
-            Dim t_File1 As String = ""
+            Dim t_FileLZ As String = ""
             ' The title-based names are used only when both resulting paths resolve inside the Txt
             ' folder, so a title holding "..\" or a rooted path falls back to the URL hash names.
-            If mResult <> "" AndAlso isInFolder(Application.StartupPath & "\Txt\", Application.StartupPath & "\Txt\" & mResult & ".txt") AndAlso isInFolder(Application.StartupPath & "\Txt\", Application.StartupPath & "\Txt\" & mResult & "lz.txt") Then
-                t_File = Application.StartupPath & "\Txt\" & mResult & ".txt" '输出文件
-                t_File1 = Application.StartupPath & "\Txt\" & mResult & "lz.txt" '输出文件
+            If mTitle <> "" AndAlso isInFolder(Application.StartupPath & "\Txt\", Application.StartupPath & "\Txt\" & mTitle & ".txt") AndAlso isInFolder(Application.StartupPath & "\Txt\", Application.StartupPath & "\Txt\" & mTitle & "lz.txt") Then
+                t_File = Application.StartupPath & "\Txt\" & mTitle & ".txt" '输出文件
+                t_FileLZ = Application.StartupPath & "\Txt\" & mTitle & "lz.txt" '输出文件
             Else
                 t_File = Application.StartupPath & "\Txt\" & ID & ".txt" '输出文件
-                t_File1 = Application.StartupPath & "\Txt\" & ID & "lz.txt" '输出文件
+                t_FileLZ = Application.StartupPath & "\Txt\" & ID & "lz.txt" '输出文件
             End If
 
             Dim strContent As String = modWeb.getCleanText(strWebContentLY)
             ' Both the lowercase and uppercase forms of <br> and &nbsp; become CRLF line breaks.
-            strContent = strContent.Replace("<br>", Chr(13) & Chr(10))
-            strContent = strContent.Replace("&nbsp;", Chr(13) & Chr(10))
-            strContent = strContent.Replace("<BR>", Chr(13) & Chr(10))
-            strContent = strContent.Replace("&NBSP;", Chr(13) & Chr(10))
-            Dim strContent1 As String = modWeb.getCleanText(strWebContent)
-            strContent1 = strContent1.Replace("<br>", Chr(13) & Chr(10))
-            strContent1 = strContent1.Replace("&nbsp;", Chr(13) & Chr(10))
-            strContent1 = strContent1.Replace("<BR>", Chr(13) & Chr(10))
-            strContent1 = strContent1.Replace("&NBSP;", Chr(13) & Chr(10))
+            strContent = strContent.Replace("<br>", vbCrLf)
+            strContent = strContent.Replace("&nbsp;", vbCrLf)
+            strContent = strContent.Replace("<BR>", vbCrLf)
+            strContent = strContent.Replace("&NBSP;", vbCrLf)
+            Dim strContentLZ As String = modWeb.getCleanText(strWebContent)
+            strContentLZ = strContentLZ.Replace("<br>", vbCrLf)
+            strContentLZ = strContentLZ.Replace("&nbsp;", vbCrLf)
+            strContentLZ = strContentLZ.Replace("<BR>", vbCrLf)
+            strContentLZ = strContentLZ.Replace("&NBSP;", vbCrLf)
             Try
                 ' The .txt file receives the cleaned field-8 text and the lz.txt file receives the
                 ' cleaned field-2 text, both in the system ANSI code page.
                 My.Computer.FileSystem.WriteAllText(t_File, strContent, False, System.Text.Encoding.Default)
-                My.Computer.FileSystem.WriteAllText(t_File1, strContent1, False, System.Text.Encoding.Default)
+                My.Computer.FileSystem.WriteAllText(t_FileLZ, strContentLZ, False, System.Text.Encoding.Default)
             Catch ex As Exception
                 ' If writing under the title-based names fails, both files are written again under
                 ' the URL hash names. A failure here is caught by the outer handler.
                 t_File = Application.StartupPath & "\Txt\" & ID & ".txt" '输出文件
                 My.Computer.FileSystem.WriteAllText(t_File, strContent, False, System.Text.Encoding.Default)
-                t_File1 = Application.StartupPath & "\Txt\" & ID & "lz.txt" '输出文件
-                My.Computer.FileSystem.WriteAllText(t_File1, strContent1, False, System.Text.Encoding.Default)
+                t_FileLZ = Application.StartupPath & "\Txt\" & ID & "lz.txt" '输出文件
+                My.Computer.FileSystem.WriteAllText(t_FileLZ, strContentLZ, False, System.Text.Encoding.Default)
             End Try
             m_Txt_File = t_File
             LinkLabel3.Tag = t_File
-            LinkLabel2.Tag = t_File1
+            LinkLabel2.Tag = t_FileLZ
             ' model.htm must contain the $Content$, $Title$ and $Page$ placeholders. The page gets
             ' the raw collected HTML, not the cleaned text.
             Dim strHTML As String = My.Computer.FileSystem.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\model.htm", System.Text.Encoding.Default)
             '将已下载的内容加入带主模板中
             strHTML = strHTML.Replace("$Content$", strWebContent)
-            strHTML = strHTML.Replace("$Title$", mResult & " （电梯版）")
+            strHTML = strHTML.Replace("$Title$", mTitle & " （电梯版）")
             strHTML = strHTML.Replace("$Page$", "")
             ID = getUrlHashValue(mUrl)
             If Not IO.Directory.Exists(G_TEMP_PATH & ID) Then IO.Directory.CreateDirectory(G_TEMP_PATH & ID)
@@ -383,8 +379,7 @@ Public Class InfoBar
     End Sub
     Public Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Try
-            Dim strlink1txt As String = Me.LinkLabel2.Text
-            Select Case strlink1txt
+            Select Case Me.LinkLabel2.Text
                 Case Is = "只看楼主"
                     Me.LinkLabel3.Enabled = False
                     Me.LinkLabel2.Enabled = False

@@ -180,9 +180,7 @@ Public Class Main
 
         Else
 
-            Dim theFilename As String
-            theFilename = makeup_Filename(Scr_num, Dir_Path, Prefix_fn, Subfix_fn)
-            Cap_screen(theFilename, Subfix_fn)
+            Cap_screen(makeup_Filename(Scr_num, Dir_Path, Prefix_fn, Subfix_fn), Subfix_fn)
         End If
     End Sub
 
@@ -221,10 +219,8 @@ Public Class Main
     End Sub
 
     Private Sub Dir_path_btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dir_path_btn.Click
-        Dim NewDir As String
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            NewDir = Standardize_path(FolderBrowserDialog1.SelectedPath)
-            Dir_path_txt.Text = NewDir
+            Dir_path_txt.Text = Standardize_path(FolderBrowserDialog1.SelectedPath)
         End If
     End Sub
 

@@ -36,7 +36,6 @@ Public Class Search
     Private Sub bwAsync1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try
             Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
-            Dim fWebContent As New ConetntDoWith.WebContent
 
             e.Result = GetSourceHtml("http://www.google.cn/search?as_q=" & Uri.EscapeDataString(mKey) & "&hl=zh-CN&newwindow=1&num=" & mCount & "&btnG=Google+%E6%90%9C%E7%B4%A2&as_epq=&as_oq=&as_eq=&lr=&cr=&as_ft=i&as_filetype=&as_qdr=all&as_occt=any&as_dt=i&as_sitesearch=&as_rights=")
             ' A click during the download asked for a new search: this result is not used.
@@ -76,14 +75,14 @@ Public Class Search
                 ' Both results are cleared on each click, so whichever worker finishes second
                 ' builds the page. If either extraction comes back empty, the page is not built.
                 If mBaiduResult <> "" Then
-                    shouResult()
+                    showResult()
                 End If
             End If
         Catch ex As Exception
             PictureBox2.Visible = False
         End Try
     End Sub
-    Private Function shouResult() As Boolean
+    Private Function showResult() As Boolean
         Try
             Dim mContent As String = My.Computer.FileSystem.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\search.htm", System.Text.Encoding.Default)
             mContent = mContent.Replace("$Title$", TextBoxKey.Text.Trim)
@@ -117,8 +116,8 @@ Public Class Search
     Private Function getSameResult(strContent As String) As String
         Dim strReturn As String = ""
         If strContent.Trim <> "" Then
-            Dim sTable As String = "<table border=.*?</table>"
-            Dim ms As MatchCollection = New Regex(sTable, RegexOptions.IgnoreCase).Matches(strContent)
+            Dim sPattern As String = "<table border=.*?</table>"
+            Dim ms As MatchCollection = New Regex(sPattern, RegexOptions.IgnoreCase).Matches(strContent)
             Dim i As Integer = 0
             Dim hTable As String = ""
             For i = 0 To ms.Count - 1
@@ -134,8 +133,8 @@ Public Class Search
     Private Function getLinkResult(strContent As String) As String
         Dim strReturn As String = ""
         If strContent.Trim <> "" Then
-            Dim sTable As String = "http://.*?"" target="
-            Dim ms As MatchCollection = New Regex(sTable, RegexOptions.IgnoreCase).Matches(strContent)
+            Dim sPattern As String = "http://.*?"" target="
+            Dim ms As MatchCollection = New Regex(sPattern, RegexOptions.IgnoreCase).Matches(strContent)
             Dim i As Integer
             For i = 0 To ms.Count - 1
                 strReturn = ms(i).Value
@@ -149,8 +148,8 @@ Public Class Search
         Dim strReturn As String = ""
         If strContent.Trim <> "" Then
             ' Only the first match is kept. If nothing matches, the result is an empty string.
-            Dim sTable As String = "<div><ol>.*?</ol></div>"
-            Dim ms As MatchCollection = New Regex(sTable, RegexOptions.IgnoreCase).Matches(strContent)
+            Dim sPattern As String = "<div><ol>.*?</ol></div>"
+            Dim ms As MatchCollection = New Regex(sPattern, RegexOptions.IgnoreCase).Matches(strContent)
             Dim i As Integer
             For i = 0 To ms.Count - 1
                 strReturn = ms(i).Value
@@ -181,7 +180,6 @@ Public Class Search
     Private Sub bwAsync2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try
             Dim worker As System.ComponentModel.BackgroundWorker = TryCast(sender, System.ComponentModel.BackgroundWorker)
-            Dim fWebContent As New ConetntDoWith.WebContent
             e.Result = GetSourceHtml("http://www.baidu.com/s?tn=baiduadv&q1=" & URLEncode(mKey) & "&q2=&q3=&q4=&rn=" & mCount & "&lm=0&ct=0&ft=&q5=&q6=")
             If worker.CancellationPending Then e.Cancel = True
 
@@ -209,7 +207,7 @@ Public Class Search
                 mBaiduResult = getBaiduResult(mBaiduResult)
 
                 If mGoogleResult <> "" Then
-                    shouResult()
+                    showResult()
                 End If
             End If
         Catch ex As Exception
@@ -221,8 +219,8 @@ Public Class Search
         If strContent.Trim <> "" Then
             ' Only the first block is kept, with its leading and trailing markup removed. If
             ' nothing matches, the result is an empty string.
-            Dim sTable As String = "<DIV id=ScriptDiv></DIV>.*?<br clear=all>"
-            Dim ms As MatchCollection = New Regex(sTable, RegexOptions.IgnoreCase).Matches(strContent)
+            Dim sPattern As String = "<DIV id=ScriptDiv></DIV>.*?<br clear=all>"
+            Dim ms As MatchCollection = New Regex(sPattern, RegexOptions.IgnoreCase).Matches(strContent)
             Dim i As Integer
             For i = 0 To ms.Count - 1
                 strReturn = ms(i).Value

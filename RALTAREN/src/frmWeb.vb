@@ -28,7 +28,7 @@ Public Class frmWeb
     Private mStrStatus As String = ""
     Private mIntProgressValue As Int32 = 0
     Private mIntProgressMax As Int32 = 0
-    Private mBoorogressVisual As Boolean = False
+    Private mBooProgressVisual As Boolean = False
     Private mlblSecImage As Image = Nothing
     Private mlblSecText As String = ""
     Private mcomboUrl As String = ""
@@ -121,12 +121,10 @@ Public Class frmWeb
             Try
                 'When a page has finished loading, update the tooltip on the corresponding tab
                 'with the new page title
-                Dim Tmp As Form = AppManager.MainForm.tc1.SelectedForm
                 For Each oTab As TabPage In AppManager.MainForm.tc1.TabPages
                     If TypeOf oTab.Form Is frmWeb Then
 
-                        Dim tmpWB As frmWeb = oTab.Form
-                        If tmpWB Is Me Then
+                        If oTab.Form Is Me Then
 
                             AppManager.MainForm.ToolTip1.SetToolTip(oTab, WB.GetTitle(True))
                         End If
@@ -222,7 +220,7 @@ Public Class frmWeb
             AppManager.MainForm.pBar.Visible = True
             AppManager.MainForm.TBRool.Visible = True
         Else
-            mBoorogressVisual = True
+            mBooProgressVisual = True
         End If
 
     End Sub
@@ -235,7 +233,7 @@ Public Class frmWeb
         Else
             mIntProgressValue = 0
             mIntProgressMax = 0
-            mBoorogressVisual = False
+            mBooProgressVisual = False
         End If
     End Sub
 
@@ -247,12 +245,12 @@ Public Class frmWeb
         ' Maximum goes first so that the cached Value always fits when it is assigned.
         AppManager.MainForm.pBar.Maximum = mIntProgressMax
         AppManager.MainForm.pBar.Value = mIntProgressValue
-        AppManager.MainForm.pBar.Visible = mBoorogressVisual
+        AppManager.MainForm.pBar.Visible = mBooProgressVisual
         AppManager.MainForm.lblStatus.Text = mStrStatus
         AppManager.MainForm.lblSec.Text = mlblSecText
         AppManager.MainForm.lblSec.Image = mlblSecImage
         AppManager.MainForm.cboURL.Text = mcomboUrl
-        AppManager.MainForm.TBRool.Visible = mBoorogressVisual
+        AppManager.MainForm.TBRool.Visible = mBooProgressVisual
         AppManager.MainForm.btnBack.Enabled = WB.CanGoBack
         AppManager.MainForm.btnForward.Enabled = WB.CanGoForward
 
@@ -261,18 +259,17 @@ Public Class frmWeb
          ByVal e As csExWB.WBDropEventArgs) Handles WB.WBDragDrop
         Try
             If e.dataobject.ContainsText Then
-                Dim sTmpStr As String = e.dataobject.GetText
-                Dim sFixUrl As String = AppManager.FixURL(sTmpStr)
-                If AppManager.IsValidUrl(sTmpStr) Then
+                Dim sDroppedText As String = e.dataobject.GetText
+                If AppManager.IsValidUrl(sDroppedText) Then
 
-                    addNewWeb(sFixUrl)
+                    addNewWeb(AppManager.FixURL(sDroppedText))
 
 
                 Else
                     ' The dropped text is kept on the menu's Tag and read back as the search term
                     ' in CMSearch_ItemClicked.
-                    CMSearch.Tag = sTmpStr
-                    KeywordToolStripMenuItem.Text = "(关键词:)" + sTmpStr
+                    CMSearch.Tag = sDroppedText
+                    KeywordToolStripMenuItem.Text = "(关键词:)" + sDroppedText
                     Dim i As Integer = 0
                     If Search1.Visible Then
                         i = Search1.Height
@@ -301,8 +298,8 @@ Public Class frmWeb
                 Exit Sub
 
             End If
-            Dim istag As String = e.ClickedItem.Tag.ToString
-            If istag = "all" Then
+            Dim sTag As String = e.ClickedItem.Tag.ToString
+            If sTag = "all" Then
                 For Each oitem As ToolStripItem In CMSearch.Items
 
                     If Not oitem.Tag Is Nothing Then
@@ -315,7 +312,7 @@ Public Class frmWeb
             Else
                 ' An existing music tab is reused, and the search goes to the first frmMusic
                 ' found. A new music tab is created only when none exists.
-                If istag = "music" Then
+                If sTag = "music" Then
                     Try
                         For Each oTab As TabPage In AppManager.MainForm.tc1.TabPages
                             If TypeOf oTab.Form Is frmMusic Then
@@ -339,7 +336,7 @@ Public Class frmWeb
                 Else
                     ' "page" opens nothing. Every other tag is a URL template whose {searchTerms}
                     ' is replaced by the dropped text.
-                    If istag <> "page" Then
+                    If sTag <> "page" Then
 
                         addNewWeb(e.ClickedItem.Tag.ToString.Replace("{searchTerms}", CMSearch.Tag.ToString))
                     End If
