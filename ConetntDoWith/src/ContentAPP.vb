@@ -6,12 +6,12 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Module ContentAPP
 
-    Public Function GetSourceHtml(ByVal SourcestrUrl As String) As String
+    Public Function GetSourceHtml(ByVal strUrl As String) As String
         Dim webResponse As System.Net.HttpWebResponse = Nothing
         Dim htmlStream As System.IO.Stream
         Dim htmlData As String = ""
         Try
-            Dim webRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(SourcestrUrl)
+            Dim webRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(strUrl)
             webRequest.Timeout = 60000
             webResponse = webRequest.GetResponse()
 
@@ -123,12 +123,12 @@ Public Module ContentAPP
     ''' </summary>
     Public Function getCleanText(ByVal strContent As String) As String
         If strContent.Trim <> "" Then
-            strContent = New Regex("<[^>]*>", RegexOptions.Multiline).Replace(strContent, AddressOf ReplaceCC)
+            strContent = New Regex("<[^>]*>", RegexOptions.Multiline).Replace(strContent, AddressOf KeepImgTag)
         End If
         Return strContent
     End Function
 
-    Private Function ReplaceCC(ByVal m As Match) As String
+    Private Function KeepImgTag(ByVal m As Match) As String
         If LCase(Left(m.Value, 4)) = "<img" Then
             Return m.Value
         Else

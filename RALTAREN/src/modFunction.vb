@@ -4,42 +4,42 @@ Imports DBBase
 
 Module modFunction
     Public Sub getTreeView(ByVal ParentID As String, ByVal pNode As TreeNode, ByVal FieldParent As String, ByVal FieldName As String, ByVal FieldID As String, ByVal ds As DataSet, ByVal ctlTree As TreeView, Optional ByVal tag As String = "", Optional ByVal orderField As String = "", Optional ByVal desc As String = "")
-        Dim temp As TreeNode, rowChild As DataRow
+        Dim nodeChild As TreeNode, rowChild As DataRow
         If ds.Tables(0).Rows.Count > 0 Then
             For Each rowChild In ds.Tables(0).Select(FieldParent & " = '" & ParentID & "'", (orderField & " " & desc).Trim)
                 If pNode Is Nothing Then
-                    temp = ctlTree.Nodes.Add(rowChild(FieldName).ToString)
-                    temp.Tag = tag & "|" & rowChild(FieldID).ToString
-                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
+                    nodeChild = ctlTree.Nodes.Add(rowChild(FieldName).ToString)
+                    nodeChild.Tag = tag & "|" & rowChild(FieldID).ToString
+                    getTreeView(rowChild(FieldID).ToString, nodeChild, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
                 Else
-                    temp = pNode.Nodes.Add(rowChild(FieldName).ToString)
-                    temp.Tag = tag & "|" & rowChild(FieldID).ToString
-                    getTreeView(rowChild(FieldID).ToString, temp, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
+                    nodeChild = pNode.Nodes.Add(rowChild(FieldName).ToString)
+                    nodeChild.Tag = tag & "|" & rowChild(FieldID).ToString
+                    getTreeView(rowChild(FieldID).ToString, nodeChild, FieldParent, FieldName, FieldID, ds, ctlTree, tag, orderField, desc)
                 End If
             Next
         End If
     End Sub
 
-    Public Sub ShowStandardError(ByVal ex As Exception, Optional ByVal er As String = "")
+    Public Sub ShowStandardError(ByVal ex As Exception, Optional ByVal strWhere As String = "")
         If ex IsNot Nothing Then
             If ex.InnerException IsNot Nothing Then
-                MessageBox.Show(ex.Message & vbLf & vbLf & ex.InnerException.Message & vbNewLine & er, "系统提示", _
+                MessageBox.Show(ex.Message & vbLf & vbLf & ex.InnerException.Message & vbNewLine & strWhere, "系统提示", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
-                MessageBox.Show(ex.Message & vbNewLine & er, "系统提示", _
+                MessageBox.Show(ex.Message & vbNewLine & strWhere, "系统提示", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
     End Sub
 
     Public Sub OpenFile(ByVal strFile As String)
-        Dim newProcess As New ProcessStartInfo
+        Dim objStartInfo As New ProcessStartInfo
 
-        newProcess.UseShellExecute = True
+        objStartInfo.UseShellExecute = True
         If File.Exists(strFile) Then
 
-            newProcess.FileName = strFile
-            Dim newProcess1200 As Process = Process.Start(newProcess)
+            objStartInfo.FileName = strFile
+            Process.Start(objStartInfo)
         End If
 
     End Sub
@@ -64,21 +64,21 @@ Module modFunction
     End Function
 
     Public Function booValueTrue(ByVal strValue As String, ByVal lBox As ListBox) As Boolean
-        Dim ename As Boolean = False
+        Dim booFound As Boolean = False
         Dim i As Integer
         If lBox.Items.Count > 0 Then
             For i = 0 To lBox.Items.Count - 1
                 If strValue = lBox.GetItemText(lBox.Items(i)) Then
-                    ename = True
+                    booFound = True
                     Exit For
                 Else
-                    ename = False
+                    booFound = False
                 End If
             Next
         Else
-            ename = False
+            booFound = False
         End If
-        Return ename
+        Return booFound
 
     End Function
 
@@ -184,7 +184,7 @@ Module modFunction
         Dim Start As Integer
         Dim strPart As String
         Dim URLLetter As String = ""
-        Dim strPart2 As String
+        Dim strHex As String
         Try
             For Start = 0 To strEnc.Length - 1
                 strPart = strEnc.Substring(Start, 1)
@@ -205,13 +205,13 @@ OTHERLETTER:
                     GoTo NEXTLETTER
 
                 End If
-                strPart2 = Hex(Asc(strPart)).PadLeft(2, "0"c)
-                If strPart2.Length > 4 Then strPart2 = strPart2.Substring(4)
+                strHex = Hex(Asc(strPart)).PadLeft(2, "0"c)
+                If strHex.Length > 4 Then strHex = strHex.Substring(4)
 
-                URLLetter &= "%" & strPart2.Substring(0, 2)
-                If strPart2.Length > 2 Then
-                    Dim strPart3 As String = strPart2.Substring(2)
-                    URLLetter &= IIf(IsNumeric(strPart2.Substring(2, 1)), Chr(Val("&H" & strPart3)), "%" & strPart3)
+                URLLetter &= "%" & strHex.Substring(0, 2)
+                If strHex.Length > 2 Then
+                    Dim strHexLow As String = strHex.Substring(2)
+                    URLLetter &= IIf(IsNumeric(strHex.Substring(2, 1)), Chr(Val("&H" & strHexLow)), "%" & strHexLow)
                 End If
 NEXTLETTER:
             Next
@@ -222,20 +222,20 @@ NEXTLETTER:
 
     End Function
 
-    Private Function getXmlFile2Dataset(ByVal xmlFile As String) As DataSet
+    Private Function getXmlFile2Dataset(ByVal strXml As String) As DataSet
         '文件读取转二Dataset
         Dim dataSetModel As New DataSet()
         Dim settings As New XmlReaderSettings()
         settings.DtdProcessing = DtdProcessing.Prohibit
         settings.XmlResolver = Nothing
-        Using schema As XmlReader = XmlReader.Create(New StringReader(xmlFile), settings)
+        Using schema As XmlReader = XmlReader.Create(New StringReader(strXml), settings)
             '二方案的框架，保证导入xml文件时列类型转换正确
             dataSetModel.ReadXmlSchema(schema)
         End Using
 
         dataSetModel.Tables(0).BeginLoadData()
 
-        Using readerSource As XmlReader = XmlReader.Create(New StringReader(xmlFile), settings)
+        Using readerSource As XmlReader = XmlReader.Create(New StringReader(strXml), settings)
             '忽略框架读文件中内容到dataset
             dataSetModel.ReadXml(readerSource, XmlReadMode.IgnoreSchema)
         End Using
@@ -292,7 +292,6 @@ NEXTLETTER:
                 ComboValue.Items.Clear()
             End If
             If ds.Tables(0).Rows.Count > 0 Then
-                dr = ds.Tables(0).Rows(0)
                 For Each dr In ds.Tables(0).Rows
                     ComboName.Items.Add(dr(DisplayMember).ToString)
                     If ComboValue IsNot Nothing Then

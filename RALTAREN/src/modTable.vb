@@ -22,8 +22,7 @@ Module modTable
             End If
 
         Catch ex As Exception
-            Dim names As String = "TSYS_DATA_DEFINITIONAdd New"
-            ApplicationLog.WriteToFile(sysParams, ex, names, Nothing)
+            ApplicationLog.WriteToFile(sysParams, ex, "TSYS_DATA_DEFINITIONAdd New", Nothing)
         End Try
         Return ds
     End Function
@@ -58,8 +57,7 @@ Module modTable
             End If
 
         Catch ex As Exception
-            Dim names As String = "TMUSIC_Add New"
-            ApplicationLog.WriteToFile(sysParams, ex, names, Nothing)
+            ApplicationLog.WriteToFile(sysParams, ex, "TMUSIC_Add New", Nothing)
         End Try
         Return ds
     End Function

@@ -1,5 +1,4 @@
 Imports System.Text.RegularExpressions
-Imports ConetntDoWith.ContentAPP
 Module modWeb
     Public m_iCurTab As Integer = 0
     Public m_iCurMenu As Integer = 0
@@ -10,12 +9,11 @@ Module modWeb
         objWB.WB.Tag = ""
 
         objWB.mBooNow = True
-        Dim objContent As New TabPage(objWB)
+        Dim objTab As New TabPage(objWB)
         m_iCountWB = m_iCountWB + 1
-        Dim strName As String = "cEXWB" & m_iCountWB.ToString
-        objWB.WB.Name = strName
+        objWB.WB.Name = "cEXWB" & m_iCountWB.ToString
 
-        AppManager.MainForm.tc1.TabPages.Add(objContent.Form)
+        AppManager.MainForm.tc1.TabPages.Add(objTab.Form)
         If strUrl.Trim = "" Then
             objWB.WB.GoHome()
         Else
@@ -29,19 +27,18 @@ Module modWeb
         Try
             Dim wc As New System.Net.WebClient
             Dim arrData As Byte() = wc.DownloadData(url)
-            Dim str As String = System.Text.Encoding.Default.GetString(arrData)
-            htmlData = str
+            htmlData = System.Text.Encoding.Default.GetString(arrData)
         Catch ex As System.Net.WebException
         End Try
         Return htmlData
     End Function
 
-    Public Function GetSourceHtml(ByVal SourcestrUrl As String) As String
+    Public Function GetSourceHtml(ByVal strUrl As String) As String
         Dim webResponse As System.Net.HttpWebResponse = Nothing
         Dim htmlStream As System.IO.Stream
         Dim htmlData As String = ""
         Try
-            Dim webRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(SourcestrUrl)
+            Dim webRequest As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(strUrl)
             webRequest.Timeout = 60000
             webResponse = webRequest.GetResponse()
 
@@ -83,8 +80,8 @@ Module modWeb
                 End If
                 Dim html As String = reader.ReadToEnd()
 
-                Dim stridx As Integer = html.IndexOf("</head>", StringComparison.InvariantCultureIgnoreCase)
-                If stridx > 0 Then html = html.Substring(0, stridx)
+                Dim intHeadEnd As Integer = html.IndexOf("</head>", StringComparison.InvariantCultureIgnoreCase)
+                If intHeadEnd > 0 Then html = html.Substring(0, intHeadEnd)
                 Dim reg As Regex = New Regex("charset\b\s*=\W*([\w\-]+)")
                 If reg.IsMatch(html) Then
                     Return reg.Match(html).Groups(1).Value
@@ -158,7 +155,7 @@ Module modWeb
         Dim strType As String = ""
         Dim strContentHtml As String = ""
         Dim strMsg As String = ""
-        Dim strHtml As String = ""
+        Dim strHtmlFile As String = ""
         Dim strSubPage As String = ""
         Dim strAfter As String = ""
         Dim strSourceWeb As String = url
@@ -191,62 +188,62 @@ Module modWeb
                             strPage = strPage.Replace("回复此帖</a>]", "回复或查看原贴</a>]&nbsp; <font color=""#FF0000"">New</font>[<a style=text-decoration:underline; href=#chat>关注此帖(像QQ一样聊天涯)</a>]&nbsp;")
                             strSubPage = getSubPageText(strPage)
                             If strSubPage <> "" Then
-                                For Each scontent As String In strSubPage.Split("▓")
-                                    If scontent.Trim <> "" Then
-                                        Dim strHash As String = modHash.getUrlHashValue(scontent)
-                                        strHtml = "c:\TYTemp\" & strHash & "\" & strHash & ".html"
-                                        strPage = strPage.Replace(scontent, strHtml)
+                                For Each strSubPageUrl As String In strSubPage.Split("▓")
+                                    If strSubPageUrl.Trim <> "" Then
+                                        Dim strHash As String = modHash.getUrlHashValue(strSubPageUrl)
+                                        strHtmlFile = "c:\TYTemp\" & strHash & "\" & strHash & ".html"
+                                        strPage = strPage.Replace(strSubPageUrl, strHtmlFile)
                                     End If
 
                                 Next
                             End If
                         End If
-                        Dim strL As Integer = 0
-                        For Each strS As String In strContent.Split("▓")
-                            Dim strT As String
-                            If strL <> 0 Then
-                                strT = getCleanText(strS)
-                                If strT.IndexOf("分页链接：") = -1 And strT.IndexOf("站内搜索") = -1 And strT.ToLower.IndexOf("font-family:") = -1 Then
-                                    Dim strDateTime As String = getDateTimeText(strT)
+                        Dim intPastHeader As Integer = 0
+                        For Each strPartData As String In strContent.Split("▓")
+                            Dim strCleanPart As String
+                            If intPastHeader <> 0 Then
+                                strCleanPart = getCleanText(strPartData)
+                                If strCleanPart.IndexOf("分页链接：") = -1 And strCleanPart.IndexOf("站内搜索") = -1 And strCleanPart.ToLower.IndexOf("font-family:") = -1 Then
+                                    Dim strDateTime As String = getDateTimeText(strCleanPart)
                                     If strDateTime.Trim <> "" Then
-                                        strT = strT.Replace(strDateTime, strDateTime & "▓")
+                                        strCleanPart = strCleanPart.Replace(strDateTime, strDateTime & "▓")
                                     End If
-                                    Dim ast As String() = strT.Split("▓")
-                                    If ast.Length > 1 Then
-                                        If ast(1).Replace("&nbsp;", "").Replace(vbLf, "").Replace(vbCr, "").Replace("<br>", "").Trim <> "" Then
-                                            If ast(0).IndexOf(strAuthor) > -1 And ast(0).IndexOf("日期：") > -1 Then
-                                                If ast(1).IndexOf("天涯百宝箱") = -1 Then
-                                                    strContentHtml = strContentHtml & "<div id=""pContentDiv""><BR>  <TD align=middle><FONT color=green size=-1>作者：" & ast(0) & " <DIV style=""WORD-WRAP: break-word"" class=content>" & ast(1) & " </div>  </div>" & vbCrLf
+                                    Dim strPostParts As String() = strCleanPart.Split("▓")
+                                    If strPostParts.Length > 1 Then
+                                        If strPostParts(1).Replace("&nbsp;", "").Replace(vbLf, "").Replace(vbCr, "").Replace("<br>", "").Trim <> "" Then
+                                            If strPostParts(0).IndexOf(strAuthor) > -1 And strPostParts(0).IndexOf("日期：") > -1 Then
+                                                If strPostParts(1).IndexOf("天涯百宝箱") = -1 Then
+                                                    strContentHtml = strContentHtml & "<div id=""pContentDiv""><BR>  <TD align=middle><FONT color=green size=-1>作者：" & strPostParts(0) & " <DIV style=""WORD-WRAP: break-word"" class=content>" & strPostParts(1) & " </div>  </div>" & vbCrLf
                                                 End If
                                             Else
-                                                If ast(1).IndexOf("天涯百宝箱") = -1 Then
-                                                    strMsg = strMsg & ast(0).Replace("回复日期：", "") & "|" & ast(1) & "▓"
+                                                If strPostParts(1).IndexOf("天涯百宝箱") = -1 Then
+                                                    strMsg = strMsg & strPostParts(0).Replace("回复日期：", "") & "|" & strPostParts(1) & "▓"
                                                 End If
                                             End If
                                         End If
-                                    ElseIf ast.Length = 1 Then
-                                        If ast(0).Replace("&nbsp;", "").Replace(vbLf, "").Replace(vbCr, "").Replace("<br>", "").Trim <> "" Then
-                                            If ast(0).IndexOf("天涯百宝箱") = -1 Then
-                                                strContentHtml = strContentHtml & "<div id=""pContentDiv""><BR>  <TD align=middle><FONT color=green size=-1>作者：" & strAuthor & " <DIV style=""WORD-WRAP: break-word"" class=content>" & ast(0) & " </div>  </div>" & vbCrLf
+                                    ElseIf strPostParts.Length = 1 Then
+                                        If strPostParts(0).Replace("&nbsp;", "").Replace(vbLf, "").Replace(vbCr, "").Replace("<br>", "").Trim <> "" Then
+                                            If strPostParts(0).IndexOf("天涯百宝箱") = -1 Then
+                                                strContentHtml = strContentHtml & "<div id=""pContentDiv""><BR>  <TD align=middle><FONT color=green size=-1>作者：" & strAuthor & " <DIV style=""WORD-WRAP: break-word"" class=content>" & strPostParts(0) & " </div>  </div>" & vbCrLf
                                             End If
                                         End If
                                     End If
                                 End If
                             End If
-                            strL = 1
+                            intPastHeader = 1
                         Next
                         strPage = strPage.Replace("#chat", strSourceWeb & "#chat")
                         Dim strModel As String = My.Computer.FileSystem.ReadAllText(Application.StartupPath & "\model.htm", System.Text.Encoding.Default)
                         strModel = strModel.Replace("$Content$", strContentHtml)
                         strModel = strModel.Replace("$Title$", strTitle)
                         strModel = strModel.Replace("$Page$", strPage)
-                        Dim strHash1 As String = modHash.getUrlHashValue(url)
-                        If Not System.IO.Directory.Exists("c:\TYTemp\" & strHash1) Then
-                            System.IO.Directory.CreateDirectory("c:\TYTemp\" & strHash1)
+                        Dim strUrlHash As String = modHash.getUrlHashValue(url)
+                        If Not System.IO.Directory.Exists("c:\TYTemp\" & strUrlHash) Then
+                            System.IO.Directory.CreateDirectory("c:\TYTemp\" & strUrlHash)
                         End If
-                        strHtml = "c:\TYTemp\" & strHash1 & "\" & strHash1 & ".html"
-                        My.Computer.FileSystem.WriteAllText(strHtml, strModel, False, System.Text.Encoding.Default)
-                        My.Computer.FileSystem.WriteAllText(strHtml.Replace(".html", "_msg.html"), getNoHtmlText(strMsg), False, System.Text.Encoding.Default)
+                        strHtmlFile = "c:\TYTemp\" & strUrlHash & "\" & strUrlHash & ".html"
+                        My.Computer.FileSystem.WriteAllText(strHtmlFile, strModel, False, System.Text.Encoding.Default)
+                        My.Computer.FileSystem.WriteAllText(strHtmlFile.Replace(".html", "_msg.html"), getNoHtmlText(strMsg), False, System.Text.Encoding.Default)
                     ElseIf url.ToLower.IndexOf(".tianya.cn") > -1 Then
                         strType = "tianya.cn"
                         strContent = GetSource(url)
@@ -263,8 +260,8 @@ Module modWeb
                         If Not System.IO.Directory.Exists("c:\TYTemp\") Then
                             System.IO.Directory.CreateDirectory("c:\TYTemp\")
                         End If
-                        strHtml = "c:\TYTemp\home.html"
-                        My.Computer.FileSystem.WriteAllText(strHtml, strContent, False, System.Text.Encoding.Default)
+                        strHtmlFile = "c:\TYTemp\home.html"
+                        My.Computer.FileSystem.WriteAllText(strHtmlFile, strContent, False, System.Text.Encoding.Default)
                     Else
                         strType = "other"
                         strContent = GetHtml(url)
@@ -273,10 +270,10 @@ Module modWeb
 
                 End If
                 If strSubPage <> "" Then
-                    For Each scontent As String In strSubPage.Split("▓")
-                        Dim strHash As String = modHash.getUrlHashValue(scontent)
+                    For Each strSubPageUrl As String In strSubPage.Split("▓")
+                        Dim strHash As String = modHash.getUrlHashValue(strSubPageUrl)
                         If Not System.IO.Directory.Exists("c:\TYTemp\" & strHash) Then
-                            strAfter = strAfter & scontent & "▓"
+                            strAfter = strAfter & strSubPageUrl & "▓"
                         End If
                     Next
                 End If
@@ -285,19 +282,18 @@ Module modWeb
                     System.IO.Directory.CreateDirectory("c:\TYTemp\")
                 End If
                 Dim strUrlHash As String = modHash.getUrlHashValue(url)
-                strHtml = "c:\TYTemp\" & strUrlHash & ".html"
-                My.Computer.FileSystem.WriteAllText(strHtml, strContent, False, System.Text.Encoding.Default)
+                strHtmlFile = "c:\TYTemp\" & strUrlHash & ".html"
+                My.Computer.FileSystem.WriteAllText(strHtmlFile, strContent, False, System.Text.Encoding.Default)
             End If
         Catch ex As Exception
-            strHtml = "error"
+            strHtmlFile = "error"
 
         End Try
 
 
-        Return strHtml & "|" & strAfter & "|" & strContentHtml & "|" & url & "|" & strType & "|" & strTitle & "|" & strSourceWeb
+        Return strHtmlFile & "|" & strAfter & "|" & strContentHtml & "|" & url & "|" & strType & "|" & strTitle & "|" & strSourceWeb
     End Function
     Public Function clearTYAD(ByVal strContent As String) As String
-        Dim strtemp As String = ""
         On Error Resume Next
         strContent = strContent.Replace(vbCrLf, "")
         strContent = strContent.Replace(vbCr, "")
@@ -374,8 +370,7 @@ Module modWeb
         End If
 
         strContent = getADText(strContent)
-        strtemp = strContent
-        Return strtemp
+        Return strContent
     End Function
 #End Region
 #Region "获取正文"
@@ -386,9 +381,9 @@ Module modWeb
             Dim matches As MatchCollection = New System.Text.RegularExpressions.Regex(regExpress, RegexOptions.IgnoreCase).Matches(strContent)
             Dim I As Integer = 0
             For I = 0 To matches.Count - 1
-                Dim strLink As String = matches(I).Value
-                If strLink.IndexOf(".swf") > -1 Then
-                    strContent = strContent.Replace(strLink, "")
+                Dim strDiv As String = matches(I).Value
+                If strDiv.IndexOf(".swf") > -1 Then
+                    strContent = strContent.Replace(strDiv, "")
                 End If
             Next
         End If
@@ -524,28 +519,28 @@ Module modWeb
 
         Return strText
     End Function
-    Public Function getCleanText(ByVal strContent As String)
+    Public Function getCleanText(ByVal strContent As String) As String
         If strContent.Trim <> "" Then
             strContent = WebRegReplace(strContent)
         End If
 
         Return strContent
     End Function
-    Private Function ReplaceCC(ByVal m As System.Text.RegularExpressions.Match) As String
+    Private Function KeepImgTag(ByVal m As System.Text.RegularExpressions.Match) As String
         If LCase(Left(m.Value, 4)) = "<img" Then
-            ReplaceCC = m.Value
+            KeepImgTag = m.Value
         Else
-            ReplaceCC = ""
+            KeepImgTag = ""
         End If
     End Function
-    Public Function WebRegReplace(ByVal Str As String) As String
-        Dim CC As Regex
-        Dim MC As MatchEvaluator
+    Public Function WebRegReplace(ByVal strContent As String) As String
+        Dim regTag As Regex
+        Dim objEvaluator As MatchEvaluator
         Dim TagFilter As String = "<[^>]*>"
-        CC = New Regex(TagFilter, RegexOptions.Multiline)
-        MC = New MatchEvaluator(AddressOf ReplaceCC)
-        Str = CC.Replace(Str, MC)
-        Return Str
+        regTag = New Regex(TagFilter, RegexOptions.Multiline)
+        objEvaluator = New MatchEvaluator(AddressOf KeepImgTag)
+        strContent = regTag.Replace(strContent, objEvaluator)
+        Return strContent
     End Function
 #End Region
 End Module
