@@ -248,7 +248,7 @@ Public Class Main
         If hotVkey_reg <> hotVkey _
             Or hotfsModifiers_reg <> hotfsModifiers Then
             'unregister old hotVkey
-            inVisibleHotkey.hotkey_unload()
+            inVisibleHotkey.Hotkey_Unload()
 
             inVisibleHotkey.Hotkey_Load()
 

@@ -15,7 +15,7 @@ Public Class MusicListen
     Private _iStartMode As Integer
 
     Dim mBooSize As Boolean = False
-    Dim mRows As Integer = 0
+    Dim mIntRow As Integer = 0
     Dim mType As String = ""
     Dim mLrc As String = ""
     Dim mIntPlay As Integer = 0
@@ -86,36 +86,36 @@ Public Class MusicListen
 
     Private Sub DVList_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DVList.CellDoubleClick
         Try
-            mRows = e.RowIndex
-            mIntPlay = mRows
-            getMusicTitle(DVList.Rows(mRows).Cells("ListName").Value.ToString, DVList.Rows(mRows).Cells("ListStatus").Value.ToString)
+            mIntRow = e.RowIndex
+            mIntPlay = mIntRow
+            getMusicTitle(DVList.Rows(mIntRow).Cells("ListName").Value.ToString, DVList.Rows(mIntRow).Cells("ListStatus").Value.ToString)
 
-            mstrTitle = "正在播放:" & DVList.Rows(mRows).Cells("ListName").Value.ToString
+            mstrTitle = "正在播放:" & DVList.Rows(mIntRow).Cells("ListName").Value.ToString
 
-            mLrc = DVList.Rows(mRows).Cells("ListLrc").Value.ToString
-            If DVList.Rows(mRows).Cells("ListLocal").Value.ToString <> "" Then
-                If DVList.Rows(mRows).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
-                    If IO.File.Exists(DVList.Rows(mRows).Cells("ListLocal").Value.ToString) Then
-                        startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString)
+            mLrc = DVList.Rows(mIntRow).Cells("ListLrc").Value.ToString
+            If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString <> "" Then
+                If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
+                    If IO.File.Exists(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString) Then
+                        startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString)
                     Else
                         mType = "download"
-                        DVList.Tag = DVList.Rows(mRows).Cells("ListLocal").Value.ToString
+                        DVList.Tag = DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString
                         startRunBG()
                     End If
                 Else
 
                     ' Plays the first URL straight from the web while a local copy is saved in the
                     ' background.
-                    startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
-                    startDownloadFile(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                    startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                    startDownloadFile(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
                 End If
             Else
                 mType = "download"
-                DVList.Tag = DVList.Rows(mRows).Cells("ListRemote").Value.ToString
+                DVList.Tag = DVList.Rows(mIntRow).Cells("ListRemote").Value.ToString
                 startRunBG()
             End If
 
-            DVList.CurrentCell = DVList.Rows(mRows).Cells(1)
+            DVList.CurrentCell = DVList.Rows(mIntRow).Cells(1)
         Catch ex As Exception
 
         End Try
@@ -124,37 +124,37 @@ Public Class MusicListen
 
     Public Sub PlayListStart()
         Try
-            mRows = 0
-            mIntPlay = mRows
+            mIntRow = 0
+            mIntPlay = mIntRow
 
-            getMusicTitle(DVList.Rows(mRows).Cells("ListName").Value.ToString, DVList.Rows(mRows).Cells("ListStatus").Value.ToString)
+            getMusicTitle(DVList.Rows(mIntRow).Cells("ListName").Value.ToString, DVList.Rows(mIntRow).Cells("ListStatus").Value.ToString)
 
-            mstrTitle = "正在播放:" & DVList.Rows(mRows).Cells("ListName").Value.ToString
+            mstrTitle = "正在播放:" & DVList.Rows(mIntRow).Cells("ListName").Value.ToString
 
-            mLrc = DVList.Rows(mRows).Cells("ListLrc").Value.ToString
-            If DVList.Rows(mRows).Cells("ListLocal").Value.ToString <> "" Then
-                If DVList.Rows(mRows).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
-                    If IO.File.Exists(DVList.Rows(mRows).Cells("ListLocal").Value.ToString) Then
-                        startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
-                        startDownloadFile(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
+            mLrc = DVList.Rows(mIntRow).Cells("ListLrc").Value.ToString
+            If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString <> "" Then
+                If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
+                    If IO.File.Exists(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString) Then
+                        startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                        startDownloadFile(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
 
                     Else
                         mType = "download"
-                        DVList.Tag = DVList.Rows(mRows).Cells("ListLocal").Value.ToString
+                        DVList.Tag = DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString
                         startRunBG()
                     End If
                 Else
-                    startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
-                    startDownloadFile(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                    startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                    startDownloadFile(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
 
                 End If
             Else
                 mType = "download"
-                DVList.Tag = DVList.Rows(mRows).Cells("ListRemote").Value.ToString
+                DVList.Tag = DVList.Rows(mIntRow).Cells("ListRemote").Value.ToString
                 startRunBG()
             End If
 
-            DVList.CurrentCell = DVList.Rows(mRows).Cells(1)
+            DVList.CurrentCell = DVList.Rows(mIntRow).Cells(1)
         Catch ex As Exception
 
         End Try
@@ -170,11 +170,11 @@ Public Class MusicListen
         MP.URL = url
         MP.Ctlcontrols.play()
         Timer1.Enabled = True
-        getMusciLrc(mLrc)
+        getMusicLrc(mLrc)
         Me.Text = mstrTitle
     End Sub
 
-    Private Sub getMusciLrc(ByVal Lrc As String)
+    Private Sub getMusicLrc(ByVal Lrc As String)
         ' ++ 判断歌词是否存在 ++
         Dim strMusicHash As String
         Dim strFile As String
@@ -217,11 +217,11 @@ Public Class MusicListen
         myDatatable.Columns.Add(myTime)
         myDatatable.Columns.Add(myContent)
 
-        Dim myFile As String
+        Dim strLrcText As String
 
         Dim strStartTime As String
 
-        myFile = My.Computer.FileSystem.ReadAllText(strFile, System.Text.Encoding.Default)
+        strLrcText = My.Computer.FileSystem.ReadAllText(strFile, System.Text.Encoding.Default)
 
         strStartTime = Format(Now, "yyyy-MM-dd ")
 
@@ -230,11 +230,10 @@ Public Class MusicListen
 
         ' Split receives only the first character of vbCrLf, so lines are split on CR alone. Every
         ' piece after the first keeps a leading LF, which is why vbLf is removed below.
-        For Each tmpStr As String In myFile.Split(vbCrLf)
+        For Each tmpStr As String In strLrcText.Split(vbCrLf)
             If tmpStr.Trim <> "" Then
                 myRow = myDatatable.NewRow
                 Dim aryStr() As String = (tmpStr.Replace("[", "").Split("]"))
-                Dim strTime As String = ""
 
                 ' A line such as "[01:23.45]text" yields "01:23.45", then "01:23:45", then its
                 ' first five characters "01:23". That is stored as today's date plus "01:23:00".
@@ -272,7 +271,6 @@ Public Class MusicListen
             Exit Sub
         End If
 
-        Dim str1 As String
         Dim iLrcCount As Integer
         Dim iLrc As Integer
 
@@ -297,7 +295,6 @@ Public Class MusicListen
         ' earlier than the position is the next line to be sung.
         For Each myRows As DataRow In myDatatable.Select("lrctime >='" & strStartTime & strTime.Replace(".", ":") & "'")
 
-            str1 = ""
             iID = myRows("ID").ToString
             ' Header rows carry -100; mapping them to 0 centres the window on the first timed
             ' line.
@@ -372,7 +369,6 @@ Public Class MusicListen
     Private Sub bwAsync_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         ' ++ 设置线程自运行函数 ++
         Try
-            Dim thisWorker As BackgroundWorker = TryCast(sender, BackgroundWorker)
 
             ' The request comes from DVList.Tag and mType, which the caller sets before
             ' startRunBG.
@@ -394,7 +390,6 @@ Public Class MusicListen
             ElseIf e.Cancelled Then
 
             Else
-                Dim i As Integer = 0
                 Dim strResult As String = e.Result.ToString
                 Dim strSql As String
 
@@ -411,14 +406,14 @@ Public Class MusicListen
                 Select Case mType
                     Case "download"
                         If strResult <> "" Then
-                            Dim myFile As String
-                            myFile = My.Computer.FileSystem.ReadAllText(strResult, System.Text.Encoding.Default)
-                            DVList.Rows(mRows).Cells("ListLocal").Value = myFile
-                            strSql = "update TMUSIC set MLocal='" & Replace(myFile, "'", "''") & "' where MID='" & Replace(Convert.ToString(DVList.Rows(mRows).Cells("ListID").Value), "'", "''") & "'"
+                            Dim strUrls As String
+                            strUrls = My.Computer.FileSystem.ReadAllText(strResult, System.Text.Encoding.Default)
+                            DVList.Rows(mIntRow).Cells("ListLocal").Value = strUrls
+                            strSql = "update TMUSIC set MLocal='" & Replace(strUrls, "'", "''") & "' where MID='" & Replace(Convert.ToString(DVList.Rows(mIntRow).Cells("ListID").Value), "'", "''") & "'"
                             DBBase.AppDB.ExecuteSql(modBas.sysParams, strSql)
 
-                            startPlay(myFile.Split("▓")(0))
-                            startDownloadFile(myFile.Split("▓")(0))
+                            startPlay(strUrls.Split("▓")(0))
+                            startDownloadFile(strUrls.Split("▓")(0))
                         End If
                     Case "downloadlrc"
                         If strResult <> "" Then
@@ -451,7 +446,7 @@ Public Class MusicListen
 
                                 ' A line break before every "[" puts each timestamp on its own
                                 ' line, which is the layout getLrcDataTable splits on. The file
-                                ' name uses the same hash of mLrc as getMusciLrc, so the next play
+                                ' name uses the same hash of mLrc as getMusicLrc, so the next play
                                 ' finds it in the cache.
                                 My.Computer.FileSystem.WriteAllText(myLrcFile, strContent.Trim.Replace("[", vbCrLf & "["), False, System.Text.Encoding.Default)
                                 mLrc = myLrcFile
@@ -540,14 +535,14 @@ Public Class MusicListen
 
                             Dim iI As Integer = 0
                             Dim iCount As Integer = matchCollection.Count - 1
-                            Dim mAge As String
+                            Dim strMatch As String
 
                             For iI = 0 To iCount
-                                mAge = matchCollection.Item(iI).Value()
+                                strMatch = matchCollection.Item(iI).Value()
 
-                                If mAge.IndexOf("." & DVList.Rows(mRows).Cells("ListFormat").Value.ToString) > -1 And mAge.IndexOf("javascript") = -1 Then
+                                If strMatch.IndexOf("." & DVList.Rows(mIntRow).Cells("ListFormat").Value.ToString) > -1 And strMatch.IndexOf("javascript") = -1 Then
 
-                                    mValue &= mAge.Replace("<a href=""", "").Replace(""">", "") & "▓"
+                                    mValue &= strMatch.Replace("<a href=""", "").Replace(""">", "") & "▓"
 
                                 End If
                             Next
@@ -594,11 +589,11 @@ Public Class MusicListen
 
             Dim iI As Integer = 0
             Dim iCount As Integer = matchCollection.Count - 1
-            Dim mAge As String
+            Dim strMatch As String
 
             For iI = 0 To iCount
-                mAge = matchCollection.Item(iI).Value()
-                strContent = strContent.Replace(mAge, "")
+                strMatch = matchCollection.Item(iI).Value()
+                strContent = strContent.Replace(strMatch, "")
             Next
 
         End If
@@ -638,8 +633,8 @@ Public Class MusicListen
     Public Sub getMusicList(ByVal strQuery As String)
         ' strQuery sits between the table name and ORDER BY, so it must be empty or a complete
         ' WHERE clause. Rows come newest MDate first, so PlayListStart plays the newest entry.
-        Dim str1 As String = "select * from TMUSIC " & strQuery & " order by MDate desc"
-        Dim mDS As DataSet = DBBase.AppDB.getDataSet(modBas.sysParams, str1)
+        Dim strSql As String = "select * from TMUSIC " & strQuery & " order by MDate desc"
+        Dim mDS As DataSet = DBBase.AppDB.getDataSet(modBas.sysParams, strSql)
         DVList.Rows.Clear()
         If mDS.Tables(0).Rows.Count > 0 Then
             Dim myRow As DataRow
@@ -705,29 +700,29 @@ Public Class MusicListen
 
     Private Sub PlayUrl(ByVal i As Integer)
         Try
-            mRows = i
-            mstrTitle = "正在播放:" & DVList.Rows(mRows).Cells("ListName").Value.ToString
+            mIntRow = i
+            mstrTitle = "正在播放:" & DVList.Rows(mIntRow).Cells("ListName").Value.ToString
 
-            mLrc = DVList.Rows(mRows).Cells("ListLrc").Value.ToString
-            If DVList.Rows(mRows).Cells("ListLocal").Value.ToString <> "" Then
-                If DVList.Rows(mRows).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
-                    If IO.File.Exists(DVList.Rows(mRows).Cells("ListLocal").Value.ToString) Then
-                        startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
+            mLrc = DVList.Rows(mIntRow).Cells("ListLrc").Value.ToString
+            If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString <> "" Then
+                If DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.IndexOf("http://") = -1 Then
+                    If IO.File.Exists(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString) Then
+                        startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
                     Else
                         mType = "download"
-                        DVList.Tag = DVList.Rows(mRows).Cells("ListLocal").Value.ToString
+                        DVList.Tag = DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString
                         startRunBG()
                     End If
                 Else
-                    startPlay(DVList.Rows(mRows).Cells("ListLocal").Value.ToString.Split("▓")(0))
+                    startPlay(DVList.Rows(mIntRow).Cells("ListLocal").Value.ToString.Split("▓")(0))
                 End If
             Else
                 mType = "download"
-                DVList.Tag = DVList.Rows(mRows).Cells("ListRemote").Value.ToString
+                DVList.Tag = DVList.Rows(mIntRow).Cells("ListRemote").Value.ToString
                 startRunBG()
             End If
 
-            DVList.CurrentCell = DVList.Rows(mRows).Cells(1)
+            DVList.CurrentCell = DVList.Rows(mIntRow).Cells(1)
 
         Catch ex As Exception
             modFunction.ShowStandardError(ex, "stratDownloadFile")
@@ -738,7 +733,7 @@ Public Class MusicListen
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         ' Any non-Nothing Tag suppresses saving the choice. Rand True means shuffle
         ' (RadioButton2).
-        If RadioButton1.Tag Is Nothing = False Then Exit Sub
+        If RadioButton1.Tag IsNot Nothing Then Exit Sub
         My.Settings.Rand = Not RadioButton1.Checked
     End Sub
 
@@ -811,7 +806,7 @@ Public Class MusicListen
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel3.LinkClicked
-        Dim myRow As Integer = 0
+        Dim iRow As Integer = 0
         ' The rows chosen are noted first: a song starting while the question is open, or
         ' removing the current row, selects another row.
         Dim booChosen(DVList.Rows.Count - 1) As Boolean
@@ -822,14 +817,14 @@ Public Class MusicListen
             Exit Sub
         End If
         Try
-            ' Walks backwards so RemoveAt does not shift rows still to be checked. myRow ends as
+            ' Walks backwards so RemoveAt does not shift rows still to be checked. iRow ends as
             ' the lowest deleted index.
             For i As Integer = DVList.Rows.Count - 1 To 0 Step -1
                 If booChosen(i) = True Then
                     Dim strSql As String = "delete from TMUSIC where MID='" & DVList.Rows(i).Cells("ListID").Value.ToString.Replace("'", "''") & "' "
                     DBBase.AppDB.ExecuteSql(modBas.sysParams, strSql)
                     DVList.Rows.RemoveAt(i)
-                    myRow = i
+                    iRow = i
                 End If
             Next
 
@@ -845,7 +840,7 @@ Public Class MusicListen
                 Next
 
                 If iCol > 0 Then
-                    DVList.CurrentCell = DVList.Rows(Math.Max(myRow - 1, 0)).Cells(iCol)
+                    DVList.CurrentCell = DVList.Rows(Math.Max(iRow - 1, 0)).Cells(iCol)
                 End If
             End If
         Catch ex As Exception
@@ -864,7 +859,7 @@ Public Class MusicListen
         Invoke(New ParamMethodInvoker(AddressOf UpdateProgress), e.BytesRead, e.TotalBytes, e.Message)
     End Sub
 
-    Private Sub startDownloadFile(ByVal strFilrUrl As String)
+    Private Sub startDownloadFile(ByVal strFileUrl As String)
         _IsPaused = False
         If HasErrors() Then
             Return
@@ -877,14 +872,14 @@ Public Class MusicListen
             ' The target row comes from CurrentCell, so the row being played must be current
             ' before this call.
             mIntDownload = DVList.CurrentCell.RowIndex
-            downloader.FileURL = strFilrUrl
+            downloader.FileURL = strFileUrl
             If System.IO.Directory.Exists(My.Settings.MusicFolder) = False Then
                 System.IO.Directory.CreateDirectory(My.Settings.MusicFolder)
             End If
             ' MusicFolder is joined without a separator, so it must end with "\". The extension is
             ' the URL's last four characters: ".../a.mp3" with name "Song" gives "Song.mp3".
             ' Invalid file-name characters become "_".
-            mDownloadFile = My.Settings.MusicFolder & getDownloadFileName(DVList.Rows(mIntDownload).Cells("ListName").Value.ToString & Strings.Right(strFilrUrl, 4))
+            mDownloadFile = My.Settings.MusicFolder & getDownloadFileName(DVList.Rows(mIntDownload).Cells("ListName").Value.ToString & Strings.Right(strFileUrl, 4))
             downloader.DownloadPath = mDownloadFile
 
             downloader.TryDownload()
@@ -901,11 +896,11 @@ Public Class MusicListen
         Return strName
     End Function
 
-    Private Sub DownloadFinished(ByVal successfull As Boolean, ByVal aborted As Boolean)
+    Private Sub DownloadFinished(ByVal successful As Boolean, ByVal aborted As Boolean)
         Invoke(New MethodInvoker(AddressOf ClearProgress))
         Invoke(New BooleanMethodInvoker(AddressOf UpdateButtons), False)
 
-        Invoke(New UpdateStatusInvoker(AddressOf UpdateStatus), successfull, aborted)
+        Invoke(New UpdateStatusInvoker(AddressOf UpdateStatus), successful, aborted)
 
     End Sub
 
@@ -914,10 +909,10 @@ Public Class MusicListen
 
     End Sub
 
-    Private Sub UpdateStatus(ByVal successfull As Boolean, ByVal aborted As Boolean)
+    Private Sub UpdateStatus(ByVal successful As Boolean, ByVal aborted As Boolean)
         Dim message As String = String.Empty
         Dim strSql As String
-        If successfull Then
+        If successful Then
             message = "下载完成!"
             ' mIntDownload is a row index. It points at the right row only while the grid is not
             ' reloaded and no rows are deleted during the download. After success, this row takes
@@ -957,8 +952,7 @@ Public Class MusicListen
 
     Private Function HasErrors() As Boolean
         Me.myerror.Clear()
-        Dim blnHasErrors As Boolean = False
-        Return blnHasErrors
+        Return False
     End Function
 
 
@@ -984,9 +978,9 @@ Public Class MusicListen
         End Try
     End Sub
 
-    Private Delegate Sub UpdateStatusInvoker(ByVal successfull As Boolean, ByVal aborted As Boolean)
+    Private Delegate Sub UpdateStatusInvoker(ByVal successful As Boolean, ByVal aborted As Boolean)
     Private Delegate Sub BooleanMethodInvoker(ByVal value As Boolean)
-    Private Delegate Sub ParamMethodInvoker(ByVal fileSize As Long, ByVal progressValue As Long, ByVal message As String)
+    Private Delegate Sub ParamMethodInvoker(ByVal bytesRead As Long, ByVal totalBytes As Long, ByVal message As String)
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Dim myForm As New frmMusicFolder

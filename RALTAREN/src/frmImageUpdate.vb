@@ -44,11 +44,11 @@ Public Class frmImageUpdate
     ''' <summary>
     ''' Both the value attribute and the argument are trimmed before comparing.
     ''' </summary>
-    Private Function FindControlByAttribute(ByVal name As String, ByVal listOfHtmlControls As HtmlElementCollection) As HtmlElement
+    Private Function FindControlByAttribute(ByVal value As String, ByVal listOfHtmlControls As HtmlElementCollection) As HtmlElement
         For Each htmlcontrol As HtmlElement In listOfHtmlControls
             If Not String.IsNullOrEmpty(htmlcontrol.OuterHtml) Then
                 Debug.Print(htmlcontrol.GetAttribute("value"))
-                If htmlcontrol.GetAttribute("value").Trim = name.Trim Then
+                If htmlcontrol.GetAttribute("value").Trim = value.Trim Then
                     Return htmlcontrol
 
                 End If
@@ -148,24 +148,24 @@ Public Class frmImageUpdate
     ''' Returns "" on empty input, no match or error.
     ''' </summary>
     Public Function getPicUrl(ByVal strContent As String) As String
-        Dim strDestULR As String = ""
+        Dim strDestUrl As String = ""
         Try
             If strContent.Trim <> "" Then
 
                 ' Matches from "Links to Share:" to the first closing quote and angle bracket.
-                Dim myRegex As String = "Links to Share:.*?"">"
-                Dim itemReg As Regex = New Regex(myRegex, RegexOptions.IgnoreCase)
+                Dim strReg As String = "Links to Share:.*?"">"
+                Dim itemReg As Regex = New Regex(strReg, RegexOptions.IgnoreCase)
                 Dim ms As MatchCollection = itemReg.Matches(strContent)
                 If ms.Count > 0 Then
-                    strDestULR = ms(0).Value
-                    strDestULR = "http://www.surkey.com/" & Mid(strDestULR, strDestULR.IndexOf("""") + 2, strDestULR.LastIndexOf("""") - strDestULR.IndexOf("""") - 1)
+                    strDestUrl = ms(0).Value
+                    strDestUrl = "http://www.surkey.com/" & Mid(strDestUrl, strDestUrl.IndexOf("""") + 2, strDestUrl.LastIndexOf("""") - strDestUrl.IndexOf("""") - 1)
                 End If
 
             End If
         Catch ex As Exception
 
         End Try
-        Return strDestULR
+        Return strDestUrl
     End Function
 
     Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click
@@ -193,7 +193,6 @@ Public Class frmImageUpdate
         ' path was pasted.
         Timer2.Enabled = False
         Timer1.Enabled = False
-        Dim click As New ClickButtonTask
         Dim sendButton As HtmlElement = FindControlByAttribute("Upload", WB.Document.All)
         sendButton.InvokeMember("click")
     End Sub

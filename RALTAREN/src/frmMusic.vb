@@ -5,8 +5,7 @@
 Public Class frmMusic
 
     ''' <summary>
-    ''' The music site's lyric address for a song, {0} being the song's name. The web stand-in in
-    ''' stubs/web answers this same address.
+    ''' The music site's lyric address for a song, {0} being the song's name.
     ''' </summary>
     Public Const LrcAddress As String = "http://mp3.baidu.com/lrc?song={0}"
 

@@ -1,12 +1,9 @@
 Public Class frmMusicFolder
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim result As DialogResult
-        Dim iniselectdir As String = ""
         FolderBrowserDialog1.Description = "请选择您要监测的文件夹,选择好后按[确定],如果放弃请按[取消]..."
         FolderBrowserDialog1.ShowNewFolderButton = True
-        result = FolderBrowserDialog1.ShowDialog()
         ' Cancelling the browser leaves the typed path unchanged.
-        If result = DialogResult.OK Then
+        If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
             TextBoxLocal.Text = FolderBrowserDialog1.SelectedPath
 
         End If

@@ -22,7 +22,7 @@ Public Class inVisibleHotkey
         End Try
     End Sub
 
-    Public Sub hotkey_unload()
+    Public Sub Hotkey_Unload()
         Try
             NativeWin32.UnregisterHotKey(Me.Handle, HOTKEY_ID)
         Catch ex As DllNotFoundException
