@@ -65,6 +65,10 @@ Public Class WebContentTests
         Assert.Contains("第一天", html)
         Assert.DoesNotContain("支持楼主", html)
         Assert.Contains("支持楼主", IO.File.ReadAllText(page.Replace(".html", "_msg.html")))
+        ' A one-page thread: its page-link block holds only the relative reply link.
+        html = IO.File.ReadAllText(New WebContent().getResultContent(ContentAPP.GetSourceHtml(Forum & "1001.shtml")))
+        Assert.Contains("<title>周末去西湖走走</title>", html.Replace(vbCr, "").Replace(vbLf, ""))
+        Assert.Contains("湖边的柳树已经很绿了。", html)
     End Sub
 
     <Fact>

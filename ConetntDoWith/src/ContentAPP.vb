@@ -55,6 +55,9 @@ Public Module ContentAPP
             Dim matches As MatchCollection = New Regex("▓分页链接：.*?回复此帖</a>", RegexOptions.IgnoreCase).Matches(strContent)
             If matches.Count > 0 Then strText = matches(0).Value
         End If
+        ' A block whose links are all relative (a one-page thread's reply link, where the caller has
+        ' not completed href="/) holds no address to cut from.
+        If strText.IndexOf("http://") = -1 Then strText = ""
         If strText <> "" Then
             strText = Mid(strText, strText.LastIndexOf("http://") + 1, strText.LastIndexOf(""">回复此帖") - strText.LastIndexOf("http://"))
         End If

@@ -145,6 +145,18 @@ Public Class BrowseTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub SearchCount_IsReadBackAfterAnExit_WhenTheRunDidNotSetIt()
+        ' frmMain.Main saves the settings at exit; the next start reads them anew.
+        Dim atExit As New RALTAREN.My.MySettings
+        Dim sCount As String = atExit.SearchCount
+        Dim sFolder As String = atExit.MusicFolder
+        atExit.Save()
+        Dim nextStart As New RALTAREN.My.MySettings
+        Assert.Equal(sCount, nextStart.SearchCount)
+        Assert.Equal(sFolder, nextStart.MusicFolder)
+    End Sub
+
     ''' <summary>Makes the e-book of the thread from its InfoBar and returns the InfoBar when done.</summary>
     Private Function MakeEBook(ByVal address As String, ByVal authorOnly As Boolean) As InfoBar
         Go(address)
